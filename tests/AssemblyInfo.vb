@@ -1,0 +1,2 @@
+' WinForms under Mono: run the tests one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
