@@ -202,7 +202,6 @@ Public Class TELTANORInstaPrint
         ' The array reference is passed, not a copy. Replacing a line by index afterwards changes
         ' what the window holds, but appends and ClearText make a new array.
         p.InstaprintDataArray = mstrStatements
-        p.HTMLText = mstrHTMLText
         frmInstaPrint.LaunchInstaprint(Me, IsModal, p)
 
     End Sub
@@ -220,6 +219,7 @@ Public Class TELTANORInstaPrint
         p.OverridePrintSettings = OverridePrintSettings
         p.FileSaveLocation = mstrFileSaveLocation
         p.InstaprintDataArray = mstrStatements
+        p.HTMLText = mstrHTMLText
         frmInstaPrint.LaunchInstaprint(Me, IsModal, p)
 
     End Sub
