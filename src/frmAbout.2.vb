@@ -8,7 +8,7 @@ Partial Friend Class frmAbout
     Private WithEvents pd As System.Drawing.Printing.PrintDocument
 #End Region
 
-    Private dicUSERSEC As New Dictionary(Of String, TELTANORNetBase.IMasterfileRetriever)
+    Private dicUSERSEC As New Dictionary(Of String, LorroZo.Databases.IMasterfileRetriever)
 #Region "Security Processing"
 
 #End Region

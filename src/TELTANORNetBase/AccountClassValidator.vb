@@ -323,10 +323,10 @@ Public Class AccountClassValidator
         Public Overrides Function ToString() As String
             Dim buffer As New System.Text.StringBuilder(SIZE)
             With buffer
-                .Append(LorroZo.ConstantsAndStructures.CoreRoutines.GetFixedLengthString(Me.District, 2, "0"c, False))
-                .Append(LorroZo.ConstantsAndStructures.CoreRoutines.GetFixedLengthString(Me.Year, 2, "0"c, False))
-                .Append(LorroZo.ConstantsAndStructures.CoreRoutines.GetFixedLengthString(Me.APRecordType, 2, " "c, True))
-                .Append(LorroZo.ConstantsAndStructures.CoreRoutines.GetFixedLengthString(Me.UnformattedAcctClassNumber, 50, " "c, True))
+                .Append(CoreRoutines.GetFixedLengthString(Me.District, 2, "0"c, False))
+                .Append(CoreRoutines.GetFixedLengthString(Me.Year, 2, "0"c, False))
+                .Append(CoreRoutines.GetFixedLengthString(Me.APRecordType, 2, " "c, True))
+                .Append(CoreRoutines.GetFixedLengthString(Me.UnformattedAcctClassNumber, 50, " "c, True))
                 ' Record type "EP" sends flag "A". Every other type sends a space in that
                 ' position.
                 If APRecordType = "EP" Then
