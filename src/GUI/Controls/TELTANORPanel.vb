@@ -749,7 +749,7 @@ Namespace GUI.Controls
                 ' both modes.
                 grBrush = New LinearGradientBrush(rcc, _BackColour1, _BackColour1, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
             Else
-                grBrush = New LinearGradientBrush(rcc, _BackColour1, _BackColour2, _GradientMode)
+                grBrush = New LinearGradientBrush(rcc, _BackColour1, _BackColour2, CType(_GradientMode, System.Drawing.Drawing2D.LinearGradientMode))
             End If
             ' Only the path is filled; outside rounded corners the transparent base background
             ' remains.
