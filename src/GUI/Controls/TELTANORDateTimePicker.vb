@@ -205,8 +205,9 @@ Partial Public Class TELTANORDateTimePicker
             With _MaskedTB
                 .Text = Nothing
                 If Value = TELTANOREnumerations.TELTANORDateTimeFormat.DD_MM_YY Then
-                    ' In the masks, 0 is a required digit and 9 an optional one. This branch
-                    ' leaves the picker's Format and CustomFormat as they were.
+                    ' In the masks, 0 is a required digit and 9 an optional one.
+                    Format = DateTimePickerFormat.Custom
+                    CustomFormat = "dd/MM/yyyy HH:mm"
                     .Mask = "00/00/0000 90:00"
                 ElseIf Value = TELTANOREnumerations.TELTANORDateTimeFormat.MM_DD_YY Then
                     Format = DateTimePickerFormat.Custom
@@ -354,12 +355,11 @@ Partial Public Class TELTANORDateTimePicker
                     _MaskedTB.Clear()
                     _DontUpdateMaskedControl = False
                 Else
-                    ' The enum member's name is used as the format string, so renaming a member
-                    ' changes what is written into the box.
-                    Dim lsDateTimeFormat As String = System.Enum.GetName(GetType(TELTANOREnumerations.TELTANORDateTimeFormat), DateTimeFormat)
+                    ' The box is written in the picker's CustomFormat, which DateTimeFormat sets
+                    ' to match the mask.
                     _DontUpdateMaskedControl = True
                     MyBase.Value = Value
-                    _MaskedTB.Text = Strings.Format(Value, lsDateTimeFormat)
+                    _MaskedTB.Text = Strings.Format(Value, CustomFormat)
                     _DontUpdateMaskedControl = False
                 End If
             End If
@@ -494,6 +494,14 @@ Partial Public Class TELTANORDateTimePicker
     Sub ClearDate()
         Value = _ZERO_DATE
     End Sub
+    ''' <summary>
+    ''' The date as the picker's default format (MM/dd/yyyy) writes it. With ipBlankIfZeroDate a
+    ''' date on or before ZERO_DATE gives an empty string, as the picker shows a blank date.
+    ''' </summary>
+    Shared Function GetDateInTELTANORStandardFormat(ByVal ipDate As Date, ByVal ipBlankIfZeroDate As Boolean) As String
+        If ipBlankIfZeroDate AndAlso ipDate <= _ZERO_DATE Then Return String.Empty
+        Return Strings.Format(ipDate, "MM/dd/yyyy")
+    End Function
 #End Region
 #Region "Public subs & functions - AssociateLabel"
     Sub ShowAssociateLabel()
@@ -748,8 +756,7 @@ Partial Public Class TELTANORDateTimePicker
             If e.KeyCode = Keys.Return Then
                 ' Return commits the current Value as the date that Escape restores.
                 _LastValue = Value
-                Dim lsDateTimeFormat As String = System.Enum.GetName(GetType(TELTANOREnumerations.TELTANORDateTimeFormat), DateTimeFormat)
-                _MaskedTB.Text = Strings.Format(Value, lsDateTimeFormat)
+                _MaskedTB.Text = Strings.Format(Value, CustomFormat)
             ElseIf e.KeyCode = Keys.Escape Then
                 '... The code below is fo the rare case when the picker is dropped down, and user hits
                 '    escape key to exit and close the drop down, but then ends up reverting to the

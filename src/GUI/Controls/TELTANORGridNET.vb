@@ -2852,7 +2852,7 @@ ExportToXls_Error:
 
                             Dim sDateString As String
 
-                            sDateString = TELTANORDateTimePicker2.GetDateInTELTANORStandardFormat(CDate(e.Value), True)
+                            sDateString = TELTANORDateTimePicker.GetDateInTELTANORStandardFormat(CDate(e.Value), True)
 
                             If String.IsNullOrEmpty(sDateString) Then
 
