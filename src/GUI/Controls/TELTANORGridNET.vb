@@ -764,9 +764,9 @@ Public Class TELTANORGridNET
         Me.Height = Math.Max(Me.Height, Me.PreferredSize.Height)
         Me.Width = Math.Max(Me.Width, Me.PreferredSize.Width)
         '2-- Now calculate how many pages it would take to print the object
-        'Calculate the no of pages, note- what an unsable calculation for more than 2 x 2 pages
-        widthFactor = Math.Round(Me.Width / (e.MarginBounds.Width))
-        heightFactor = Math.Round(Me.Height / (e.MarginBounds.Height))
+        'Calculate the no of pages: a part of a page, however small, takes a whole page
+        widthFactor = Math.Ceiling(Me.Width / (e.MarginBounds.Width))
+        heightFactor = Math.Ceiling(Me.Height / (e.MarginBounds.Height))
         Dim NoOfVerticalPages As Integer = widthFactor * heightFactor
 
         If _JustCalculateNoOfPages Then
@@ -1634,6 +1634,69 @@ Public Class TELTANORGridNET
         writer.Close()
 
     End Sub
+
+    ''' <summary>
+    ''' Writes the heading and the visible columns, in display order, as a table in an RTF file that
+    ''' Word opens, named like the generated text files (Out plus the date and time) in the grid's
+    ''' FileSaveLocation, and opens it with the program the system associates with .rtf.
+    ''' </summary>
+    Shared Sub ExportToWord(ByVal DGV As TELTANORGridNET, ByVal Heading As String, ByVal IncludeColumnHeaders As Boolean, ByVal bolOpen As Boolean)
+        Dim ColumnsArr As DataGridViewColumn() = getColumnsOfGridSortedByDisplayIndex(DGV)
+        Dim FileName As String = DGV.FileSaveLocation & "Out" & Format(Now, "yyyyMMddHHmmss") & ".rtf"
+        Dim rtf As New System.Text.StringBuilder("{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\fs20" & vbCrLf)
+        Dim rowDef As New System.Text.StringBuilder("\trowd\trgaph60")
+
+        If Not String.IsNullOrEmpty(Heading) Then rtf.Append("{\pard\b\fs28 " & Escape(Heading) & "\par}" & vbCrLf)
+        If ColumnsArr IsNot Nothing Then
+            For intCounter As Integer = 0 To ColumnsArr.Length - 1
+                rowDef.Append("\clbrdrt\brdrs\clbrdrl\brdrs\clbrdrb\brdrs\clbrdrr\brdrs\cellx" & CStr((intCounter + 1) * 1800))
+            Next
+            If IncludeColumnHeaders Then
+                rtf.Append(rowDef.ToString & vbCrLf)
+                For Each col As DataGridViewColumn In ColumnsArr
+                    rtf.Append("\pard\intbl\b " & Escape(col.HeaderText) & "\b0\cell ")
+                Next
+                rtf.Append("\row" & vbCrLf)
+            End If
+            For Each row As DataGridViewRow In DGV.Rows
+                If Not row.IsNewRow Then
+                    rtf.Append(rowDef.ToString & vbCrLf)
+                    For Each col As DataGridViewColumn In ColumnsArr
+                        rtf.Append("\pard\intbl " & Escape(row.Cells(col.Index).FormattedValue) & "\cell ")
+                    Next
+                    rtf.Append("\row" & vbCrLf)
+                End If
+            Next
+        End If
+        rtf.Append("\pard\par}")
+        System.IO.File.WriteAllText(FileName, rtf.ToString, System.Text.Encoding.ASCII)
+
+        If bolOpen Then
+            ' As the text-file target does: the file itself is started, so its associated program opens it.
+            Try
+                Dim WordProcess As New System.Diagnostics.Process
+                WordProcess.StartInfo.FileName = FileName
+                WordProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                WordProcess.Start()
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>Text for RTF: \, { and } escaped, characters past ASCII as \uN?.</summary>
+    Private Shared Function Escape(ByVal v As Object) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In If(v Is Nothing, "", v.ToString)
+            If c = "\"c OrElse c = "{"c OrElse c = "}"c Then
+                sb.Append("\"c).Append(c)
+            ElseIf AscW(c) > 127 Then
+                sb.Append("\u" & CStr(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c))) & "?")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
 
     Private Declare Auto Function BitBlt Lib "gdi32.dll" Alias "BitBlt" (ByVal pHdc As IntPtr, ByVal iX As Int32, ByVal iY As Int32, ByVal iWidth As Int32, ByVal iHeight As Int32, ByVal pHdcSource As IntPtr, ByVal iXSource As Int32, ByVal iYSource As Int32, ByVal dw As Int32) As Boolean
 
