@@ -1,5 +1,5 @@
 Imports LorroZo.TELTANORNetBase
-Imports LorroZo.TELTANORNetDatabases
+Imports LorroZo.Databases
 Imports LorroZo.GUI.Controls
 Imports System.Drawing.Printing
 
@@ -245,6 +245,21 @@ Public Class TELTANORGridNET
             End If
         End Set
     End Property
+
+    ''' <summary>
+    ''' The account-class editor's lookup request is handed on to the grid's host as
+    ''' AcctClassRequestLookUp for the current cell.
+    ''' </summary>
+    Private Sub TELTANORGridNET_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles Me.EditingControlShowing
+        Dim acct As TELTANORAccountClassEditingControl = TryCast(e.Control, TELTANORAccountClassEditingControl)
+        If acct Is Nothing Then Exit Sub
+        RemoveHandler acct.AccountLookupRequested, AddressOf AcctClassLookUp
+        AddHandler acct.AccountLookupRequested, AddressOf AcctClassLookUp
+    End Sub
+
+    Private Sub AcctClassLookUp(ByVal sender As Object, ByVal e As EventArgs)
+        If CurrentCell IsNot Nothing Then RaiseEvent AcctClassRequestLookUp(CurrentCell.RowIndex, CurrentCell.ColumnIndex)
+    End Sub
 
 #End Region
 
