@@ -34,12 +34,14 @@ Public Module TELTANORGlobal
         __ClientXDSCallBack = cb
     End Sub
 
+    Private ReadOnly _art As New System.Resources.ResourceManager("LorroZo.Resources", GetType(TELTANORGlobal).Assembly)
+
     Public Function GetTELTANORIcon(ByVal name As String) As Icon
-        Return New Icon(New IO.MemoryStream(CType(My.Resources.Resources.ResourceManager.GetObject(name), Byte())))
+        Return New Icon(New IO.MemoryStream(CType(_art.GetObject(name), Byte())))
     End Function
 
     Public Function GetTELTANORBitmap(ByVal name As String) As Image
-        Return Image.FromStream(New IO.MemoryStream(CType(My.Resources.Resources.ResourceManager.GetObject(name), Byte())))
+        Return Image.FromStream(New IO.MemoryStream(CType(_art.GetObject(name), Byte())))
     End Function
 
     ''' <summary>True for Nothing, empty text, or text of only spaces and NUL characters.</summary>
