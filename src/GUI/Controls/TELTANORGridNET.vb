@@ -1880,7 +1880,7 @@ Public Class TELTANORGridNET
 
                     ' A cell whose read failed comes back as " ", not "", so it is written as a
                     ' space rather than as DBNull.
-                    If DGV.GetCellValue(DGVColumn.Index, row.Index) = "" Then
+                    If Convert.ToString(DGV.GetCellValue(DGVColumn.Index, row.Index)) = "" Then
                         'Use Nothing will set the value to empty, which in  ADODB is treated as a 0 value.
                         'for text numeric fields or a null value for text fields.
                         Try
@@ -1924,8 +1924,9 @@ Public Class TELTANORGridNET
         ' From the line above onwards every error in this method is ignored, not only an error
         ' from GetObject.
         xlapp = GetObject(, "Microsoft.Office.Interop.Excel.Application")
-        ' Error 429 means no running Excel could be attached, so a new instance is started.
-        If Err.Number = 429 Then
+        ' No running Excel could be attached (error 429; Mono's runtime numbers it 5), so a new
+        ' instance is started.
+        If xlapp Is Nothing Then
             xlapp = New Microsoft.Office.Interop.Excel.ApplicationClass
             With xlapp.UserControl
             End With
