@@ -295,7 +295,7 @@ Partial Friend Class frmAbout
 
         Clipboard.Clear()
 
-        Dim u = New Dictionary(Of String, IMasterfileRetriever)
+        Dim u = New Dictionary(Of String, Databases.IMasterfileRetriever)
 
         Dim strDelim As String = ""
 

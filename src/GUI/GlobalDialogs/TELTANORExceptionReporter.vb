@@ -108,7 +108,7 @@ Public Class TELTANORExceptionReporter
     ''' </summary>
     Public Shared Function GetVersionInfo() As String
 
-        Dim usersecList As New Dictionary(Of String, IMasterfileRetriever)
+        Dim usersecList As New Dictionary(Of String, Databases.IMasterfileRetriever)
         Dim userSecString As String = ""
 
         ' Build the usersec list
