@@ -77,8 +77,8 @@ Friend Class frmText2PDF
       .fontSize = cmbFontSize.Text
       ' The rotate list index is the angle in degrees.
       .rotation = cmbRotate.SelectedIndex
-      .paperWidth = CType(cmbPaperSize.get_ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theWidth
-      .paperHeight = CType(cmbPaperSize.get_ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theHeight
+      .paperWidth = CType(cmbPaperSize.ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theWidth
+      .paperHeight = CType(cmbPaperSize.ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theHeight
       .VerticalSpacing = CType(cmbVerticalSpacing.Text, Double)
       .leftMargin = CType(cmbLeftMargin.Text, Double)
       .topMargin = CType(cmbTopMargin.Text, Double)
@@ -186,10 +186,10 @@ Friend Class frmText2PDF
       .AddItem("14 x 11 - Landscape", z(3))
       ' Indexes 0 to 3 must carry a Dimension tag, since GetPDFInfo and CalculateVerticalSpacing
       ' cast the tag of the selected item.
-      .set_ListItemTag(0, z(0))
-      .set_ListItemTag(1, z(1))
-      .set_ListItemTag(2, z(2))
-      .set_ListItemTag(3, z(3))
+      .ListItemTag(0) = z(0)
+      .ListItemTag(1) = z(1)
+      .ListItemTag(2) = z(2)
+      .ListItemTag(3) = z(3)
       .SelectedIndex = _DefaultPaperSizeIndex
     End With
   End Sub
@@ -331,7 +331,7 @@ Friend Class frmText2PDF
 
       ' There are 72 points to the inch, and paper sizes are held in inches.
       inchConversionFactor = 72
-      pixelHeight = inchConversionFactor * CType(cmbPaperSize.get_ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theHeight
+      pixelHeight = inchConversionFactor * CType(cmbPaperSize.ListItemTag(cmbPaperSize.SelectedIndex), Dimension).theHeight
       fontSize = Val(cmbFontSize.Text)
       For i As Integer = 0 To cmbVerticalSpacing.ListCount - 1
         verticalSpacing = fontSize * Val(cmbVerticalSpacing(i).ListItemObject.ToString)
