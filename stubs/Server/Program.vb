@@ -182,8 +182,10 @@ Module Program
                 If hit Is Nothing Then r.Status = "04" Else r.Info = hit(3)
             Case "GLD/04/06"
                 Dim d = District(CInt(data.Substring(0, 3)).ToString("00"), data.Substring(3, 4))
+                ' A district that is not on file is a complete reply with no record; 04 is
+                ' left for a request that fails.
                 If d Is Nothing Then
-                    r.Status = "04" : r.Info = "District not on file"
+                    r.Info = "District not on file"
                 Else
                     r.RecSize = 167 : r.Records.Add(DistrictRecord(d))
                 End If
