@@ -1,5 +1,5 @@
 Imports LorroZo.TELTANORNetBase
-Imports LorroZo.TELTANORNetDatabases
+Imports LorroZo.Databases
 Imports LorroZo.GUI.Controls
 Imports System.Drawing.Printing
 
@@ -245,6 +245,21 @@ Public Class TELTANORGridNET
             End If
         End Set
     End Property
+
+    ''' <summary>
+    ''' The account-class editor's lookup request is handed on to the grid's host as
+    ''' AcctClassRequestLookUp for the current cell.
+    ''' </summary>
+    Private Sub TELTANORGridNET_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles Me.EditingControlShowing
+        Dim acct As TELTANORAccountClassEditingControl = TryCast(e.Control, TELTANORAccountClassEditingControl)
+        If acct Is Nothing Then Exit Sub
+        RemoveHandler acct.AccountLookupRequested, AddressOf AcctClassLookUp
+        AddHandler acct.AccountLookupRequested, AddressOf AcctClassLookUp
+    End Sub
+
+    Private Sub AcctClassLookUp(ByVal sender As Object, ByVal e As EventArgs)
+        If CurrentCell IsNot Nothing Then RaiseEvent AcctClassRequestLookUp(CurrentCell.RowIndex, CurrentCell.ColumnIndex)
+    End Sub
 
 #End Region
 
@@ -764,9 +779,9 @@ Public Class TELTANORGridNET
         Me.Height = Math.Max(Me.Height, Me.PreferredSize.Height)
         Me.Width = Math.Max(Me.Width, Me.PreferredSize.Width)
         '2-- Now calculate how many pages it would take to print the object
-        'Calculate the no of pages, note- what an unsable calculation for more than 2 x 2 pages
-        widthFactor = Math.Round(Me.Width / (e.MarginBounds.Width))
-        heightFactor = Math.Round(Me.Height / (e.MarginBounds.Height))
+        'Calculate the no of pages: a part of a page, however small, takes a whole page
+        widthFactor = Math.Ceiling(Me.Width / (e.MarginBounds.Width))
+        heightFactor = Math.Ceiling(Me.Height / (e.MarginBounds.Height))
         Dim NoOfVerticalPages As Integer = widthFactor * heightFactor
 
         If _JustCalculateNoOfPages Then
@@ -1635,6 +1650,69 @@ Public Class TELTANORGridNET
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the heading and the visible columns, in display order, as a table in an RTF file that
+    ''' Word opens, named like the generated text files (Out plus the date and time) in the grid's
+    ''' FileSaveLocation, and opens it with the program the system associates with .rtf.
+    ''' </summary>
+    Shared Sub ExportToWord(ByVal DGV As TELTANORGridNET, ByVal Heading As String, ByVal IncludeColumnHeaders As Boolean, ByVal bolOpen As Boolean)
+        Dim ColumnsArr As DataGridViewColumn() = getColumnsOfGridSortedByDisplayIndex(DGV)
+        Dim FileName As String = DGV.FileSaveLocation & "Out" & Format(Now, "yyyyMMddHHmmss") & ".rtf"
+        Dim rtf As New System.Text.StringBuilder("{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\fs20" & vbCrLf)
+        Dim rowDef As New System.Text.StringBuilder("\trowd\trgaph60")
+
+        If Not String.IsNullOrEmpty(Heading) Then rtf.Append("{\pard\b\fs28 " & Escape(Heading) & "\par}" & vbCrLf)
+        If ColumnsArr IsNot Nothing Then
+            For intCounter As Integer = 0 To ColumnsArr.Length - 1
+                rowDef.Append("\clbrdrt\brdrs\clbrdrl\brdrs\clbrdrb\brdrs\clbrdrr\brdrs\cellx" & CStr((intCounter + 1) * 1800))
+            Next
+            If IncludeColumnHeaders Then
+                rtf.Append(rowDef.ToString & vbCrLf)
+                For Each col As DataGridViewColumn In ColumnsArr
+                    rtf.Append("\pard\intbl\b " & Escape(col.HeaderText) & "\b0\cell ")
+                Next
+                rtf.Append("\row" & vbCrLf)
+            End If
+            For Each row As DataGridViewRow In DGV.Rows
+                If Not row.IsNewRow Then
+                    rtf.Append(rowDef.ToString & vbCrLf)
+                    For Each col As DataGridViewColumn In ColumnsArr
+                        rtf.Append("\pard\intbl " & Escape(row.Cells(col.Index).FormattedValue) & "\cell ")
+                    Next
+                    rtf.Append("\row" & vbCrLf)
+                End If
+            Next
+        End If
+        rtf.Append("\pard\par}")
+        System.IO.File.WriteAllText(FileName, rtf.ToString, System.Text.Encoding.ASCII)
+
+        If bolOpen Then
+            ' As the text-file target does: the file itself is started, so its associated program opens it.
+            Try
+                Dim WordProcess As New System.Diagnostics.Process
+                WordProcess.StartInfo.FileName = FileName
+                WordProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                WordProcess.Start()
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>Text for RTF: \, { and } escaped, characters past ASCII as \uN?.</summary>
+    Private Shared Function Escape(ByVal v As Object) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In If(v Is Nothing, "", v.ToString)
+            If c = "\"c OrElse c = "{"c OrElse c = "}"c Then
+                sb.Append("\"c).Append(c)
+            ElseIf AscW(c) > 127 Then
+                sb.Append("\u" & CStr(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c))) & "?")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
     Private Declare Auto Function BitBlt Lib "gdi32.dll" Alias "BitBlt" (ByVal pHdc As IntPtr, ByVal iX As Int32, ByVal iY As Int32, ByVal iWidth As Int32, ByVal iHeight As Int32, ByVal pHdcSource As IntPtr, ByVal iXSource As Int32, ByVal iYSource As Int32, ByVal dw As Int32) As Boolean
 
     ''' <summary>
@@ -1817,7 +1895,7 @@ Public Class TELTANORGridNET
 
                     ' A cell whose read failed comes back as " ", not "", so it is written as a
                     ' space rather than as DBNull.
-                    If DGV.GetCellValue(DGVColumn.Index, row.Index) = "" Then
+                    If Convert.ToString(DGV.GetCellValue(DGVColumn.Index, row.Index)) = "" Then
                         'Use Nothing will set the value to empty, which in  ADODB is treated as a 0 value.
                         'for text numeric fields or a null value for text fields.
                         Try
@@ -1861,8 +1939,9 @@ Public Class TELTANORGridNET
         ' From the line above onwards every error in this method is ignored, not only an error
         ' from GetObject.
         xlapp = GetObject(, "Microsoft.Office.Interop.Excel.Application")
-        ' Error 429 means no running Excel could be attached, so a new instance is started.
-        If Err.Number = 429 Then
+        ' No running Excel could be attached (error 429; Mono's runtime numbers it 5), so a new
+        ' instance is started.
+        If xlapp Is Nothing Then
             xlapp = New Microsoft.Office.Interop.Excel.ApplicationClass
             With xlapp.UserControl
             End With
@@ -2852,7 +2931,7 @@ ExportToXls_Error:
 
                             Dim sDateString As String
 
-                            sDateString = TELTANORDateTimePicker2.GetDateInTELTANORStandardFormat(CDate(e.Value), True)
+                            sDateString = TELTANORDateTimePicker.GetDateInTELTANORStandardFormat(CDate(e.Value), True)
 
                             If String.IsNullOrEmpty(sDateString) Then
 
