@@ -228,7 +228,7 @@ Friend Class frmText2PDF
     End If
   End Sub
 
-  Private Sub _PDFC_UpdateStatus(ByRef msg As String)
+  Private Sub _PDFC_UpdateStatus(ByRef msg As String) Handles _PDFC.UpdateStatus
     UpdateStatus(msg)
   End Sub
   Private Sub UpdateStatus(msg As String)

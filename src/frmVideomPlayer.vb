@@ -46,6 +46,7 @@ Public Class frmVideomPlayer
     End Sub
     Public Sub New(ByVal theMainForm As System.Windows.Forms.Form)
         Me.New()
+        _mainForm = theMainForm
         Try
             Me.Visible = False
         Catch ex As Exception
