@@ -1,5 +1,6 @@
 ' Test helper: starts the already-built stand-in server (stubs/Server, copied beside the tests) with
-' mono on a free loopback port, points TELTANORClass at it, and stops it when the tests end.
+' mono on a free loopback port and points TELTANORClass at it. The server stops when the test
+' process ends (its standard input closes).
 Imports System.Net
 Imports System.Net.Sockets
 Imports LorroZo.TELTANORNetBase
@@ -17,9 +18,8 @@ Public Class StandInServer
         l.Stop()
         StoreDir = Path.Combine(Path.GetTempPath(), "lzstore" & Guid.NewGuid.ToString("N"))
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LorroZo.StandInServer.exe")
-        _proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & Port & " """ & StoreDir & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        _proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & Port & " """ & StoreDir & """ -stdin") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
         _proc.StandardOutput.ReadLine()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() _proc.Kill()
         TELTANORClass.Server = "127.0.0.1"
         TELTANORClass.Port = Port
         TELTANORClass.UserName = "jsmith"

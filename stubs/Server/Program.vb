@@ -4,7 +4,8 @@
 ' the data files in data\ (districts, accounts, field master and field values, USERSEC rows, help
 ' index). Settings are kept in settings.txt and the help-use log in helplog.txt, both in the
 ' folder given as the second argument (default: the program's folder).
-'   mono LorroZo.StandInServer.exe <port> [store folder]
+'   mono LorroZo.StandInServer.exe <port> [store folder] [-stdin]
+' With -stdin it stops when its standard input closes (so a test run that started it takes it down).
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
@@ -21,7 +22,15 @@ Module Program
     Sub Main(ByVal args() As String)
         Dim port As Integer = CInt(args(0))
         DataDir = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
-        StoreDir = If(args.Length > 1, args(1), AppDomain.CurrentDomain.BaseDirectory)
+        StoreDir = If(args.Length > 1 AndAlso args(1) <> "-stdin", args(1), AppDomain.CurrentDomain.BaseDirectory)
+        If args.Contains("-stdin") Then
+            Dim watch As New Thread(Sub()
+                                        While Console.In.ReadLine() IsNot Nothing
+                                        End While
+                                        Environment.Exit(0)
+                                    End Sub) With {.IsBackground = True}
+            watch.Start()
+        End If
         Directory.CreateDirectory(StoreDir)
         For Each f In Rows(Path.Combine(StoreDir, "settings.txt"), True)
             Settings(Unescape(f(0))) = Unescape(f(1))
