@@ -116,6 +116,12 @@ Public Class BackEndTests
     End Sub
 
     <Fact>
+    Public Sub PlaceholderArtLoads()
+        Assert.Equal(New Size(24, 24), TELTANORGlobal.GetTELTANORIcon("icoEXITS24").ToBitmap.Size)
+        Assert.NotNull(TELTANORGlobal.GetTELTANORBitmap("bmpQSSOASISPALMS"))
+    End Sub
+
+    <Fact>
     Public Sub GridSortOrdersDatesNumbersAndText()
         Assert.True(CoreRoutines.GridSortDateCompare("12/31/2023", "01/02/2024") < 0)
         Assert.True(CoreRoutines.GridSortDateCompare("9", "10") < 0)
