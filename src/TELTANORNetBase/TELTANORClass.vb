@@ -19,17 +19,28 @@ Public Class TELTANORClass
     Public Shared CanLoadTest As Boolean = False
 
     ''' <summary>
-    ''' Looks key up in the help book's index on the server. found gets the index entry, or stays
-    ''' as it was when the book has no such key.
+    ''' Looks key up among the help books' jump-key tags (modGlobal._HELPPTAG). found gets the
+    ''' tag's full name, or stays as it was when the book has no such key of that kind.
     ''' </summary>
     Public Shared Sub HelpFindKey(ByVal book As String, ByVal key As String, ByVal kind As String, ByRef found As String)
-        Dim reply = QSSXDSProxy.XDSRequest("HK", book, key, kind)
-        If reply.Header.strStatus = "03" Then found = reply.Info
+        For i As Integer = 0 To modGlobal._HELPPTAG.Count
+            Dim t As clsDocumentTag = modGlobal._HELPPTAG(i)
+            If t IsNot Nothing AndAlso t.ID = book.ToLower AndAlso t.Tag = key.ToLower AndAlso t.TagType = kind.ToLower Then
+                found = t.FullTag
+                Exit Sub
+            End If
+        Next
     End Sub
 
-    ''' <summary>Sends a help viewer request (open a book at a key, show the main menu, ...).</summary>
+    ''' <summary>
+    ''' A help request: open a book (at a key), show the documentation menu (showmain) or list a
+    ''' program's security settings (usersec). The hosting program carries it out.
+    ''' </summary>
+    Public Shared Event HelpRequested(ByVal action As String, ByVal book As String, ByVal key As String, ByVal kind As String)
+
+    ''' <summary>Hands a help request on to the hosting program (HelpRequested).</summary>
     Public Shared Sub HelpAddRequest(ByVal action As String, ByVal book As String, ByVal key As String, ByVal kind As String)
-        QSSXDSProxy.XDSRequest("HR", action, book, key, kind, UserName)
+        RaiseEvent HelpRequested(action, book, key, kind)
     End Sub
 
 End Class
