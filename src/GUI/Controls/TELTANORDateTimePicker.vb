@@ -203,7 +203,7 @@ Partial Public Class TELTANORDateTimePicker
             '    set _MaskedTB.Text to nothing in order to prevent this from happening.
             _DateTimeFormat = Value
             With _MaskedTB
-                .Text = Nothing
+                .Text = String.Empty
                 If Value = TELTANOREnumerations.TELTANORDateTimeFormat.DD_MM_YY Then
                     ' In the masks, 0 is a required digit and 9 an optional one.
                     Format = DateTimePickerFormat.Custom
