@@ -30,11 +30,11 @@ Partial Friend Class frmAbout
     ''' <summary>
     ''' Hovering gives the label a 3D border. Leaving it or entering GroupBox1 clears the border.
     ''' </summary>
-    Private Sub lbl3DQSS_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub lbl3DQSS_MouseEnter(sender As Object, e As EventArgs) Handles lbl3DQSS.MouseEnter
         If lbl3DQSS.BorderStyle <> BorderStyle.Fixed3D Then lbl3DQSS.BorderStyle = BorderStyle.Fixed3D
     End Sub
 
-    Private Sub lbl3DQSS_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub lbl3DQSS_MouseLeave(sender As Object, e As EventArgs) Handles lbl3DQSS.MouseLeave
         If lbl3DQSS.BorderStyle <> BorderStyle.None Then lbl3DQSS.BorderStyle = BorderStyle.None
     End Sub
 
