@@ -34,7 +34,7 @@ Partial Friend Class frmAbout
         Me.txtFileVersion.Visible = True
         Me.dgvFileVersion.Visible = False
 
-        strFile = TELTANORPathDataRoot & "\Updates"
+        strFile = TELTANORPathDataRoot & "\updates"
 
         If optPackageDescription.Checked Then
             lblTELTANORDescription.Text = "Package Description"

@@ -34,14 +34,15 @@ Public Module TELTANORGlobal
         __ClientXDSCallBack = cb
     End Sub
 
+    ' The art is kept as base64 text: a Byte() resource is not read back under Mono.
     Private ReadOnly _art As New System.Resources.ResourceManager("LorroZo.Resources", GetType(TELTANORGlobal).Assembly)
 
     Public Function GetTELTANORIcon(ByVal name As String) As Icon
-        Return New Icon(New IO.MemoryStream(CType(_art.GetObject(name), Byte())))
+        Return New Icon(New IO.MemoryStream(Convert.FromBase64String(_art.GetString(name))))
     End Function
 
     Public Function GetTELTANORBitmap(ByVal name As String) As Image
-        Return Image.FromStream(New IO.MemoryStream(CType(_art.GetObject(name), Byte())))
+        Return Image.FromStream(New IO.MemoryStream(Convert.FromBase64String(_art.GetString(name))))
     End Function
 
     ''' <summary>True for Nothing, empty text, or text of only spaces and NUL characters.</summary>
