@@ -157,7 +157,8 @@ Partial Friend Class frmAbout
         Next
         With dgvFileVersion
             i = 0
-            .Rows.Clear() : .RowCount = fi.Length
+            ' The grid's new row counts in RowCount; without it the last file would land on that row.
+            .Rows.Clear() : .RowCount = fi.Length + If(.AllowUserToAddRows, 1, 0)
             For Each info In fi
                 .Item(0, i).Value = info.Name
                 ' FileVersion is Nothing for a file without version information, which leaves the

@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 Imports System.Reflection.Emit
 Imports LorroZo.TELTANORNetBase
@@ -8,17 +9,25 @@ Public Class DialogsTests
     ' Runs act on the named form once it is on screen (from a timer, while show's modal loop runs).
     Private Shared Function WhileShown(Of T)(formName As String, act As Action(Of Form), show As Func(Of T)) As T
         Dim tm As New Timer With {.Interval = 150}
+        Dim err As Exception = Nothing
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms
-                                    If f.Name = formName AndAlso f.Visible Then tm.Stop() : act(f) : Exit For
+                                    If f.Name = formName AndAlso f.Visible Then
+                                        tm.Stop()
+                                        Try
+                                            act(f)
+                                        Catch ex As Exception
+                                            err = ex : f.Close()
+                                        End Try
+                                        Exit For
+                                    End If
                                 Next
                             End Sub
         tm.Start()
-        Try
-            Return show()
-        Finally
-            tm.Dispose()
-        End Try
+        Dim result As T = show()
+        tm.Dispose()
+        If err IsNot Nothing Then Throw New Exception("In " & formName & ": " & err.Message, err)
+        Return result
     End Function
 
     Private Shared Function Find(Of C As Control)(f As Form, name As String) As C
@@ -127,6 +136,114 @@ Public Class DialogsTests
         Assert.Equal("P", about.GetFieldFromPackage(PackageFile, "$Installation Flag"))
         Assert.Equal("", about.GetFieldFromPackage(PackageFile, "$Nothing Here"))
         Assert.Null(about.GetFieldFromPackage(PackageFile & ".missing", "$version"))
+    End Sub
+
+    Private Shared Function Cells(g As DataGridView, row As Integer) As String
+        Return String.Join("|", Enumerable.Range(0, 4).Select(Function(c) CStr(g.Item(c, row).Value)))
+    End Function
+
+    ' The session as a program has it: signed on to the stand-in server, with a second socket.
+    Private Shared Function SignOn() As String
+        StandInServer.Start()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "about" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "TELTANORControlCenter"))
+        For Each dll In {"LorroZo.dll", "LorroZo.Stubs.dll"}
+            File.Copy(Path.Combine(Bin(), dll), Path.Combine(dir, "TELTANORControlCenter", dll))
+        Next
+        TELTANORGlobal.TELTANORPathDataRoot = Path.Combine(RepoRoot(), "examples", "data")
+        TELTANORGlobal.TELTANORPathEXE = dir
+        TELTANORGlobal.TELTANORPathDataQCCUser = Path.Combine(dir, "user")
+        TELTANORClass.UserDiNo = "07" : TELTANORClass.UserSite = "001" : TELTANORClass.UserYear = "12"
+        StandInServer.Socket() : StandInServer.Socket()
+        Return "127.0.0.1:" & StandInServer.Port
+    End Function
+
+    <Fact>
+    Public Sub AboutShowsSessionPackageUsersecAndSecondarySockets()
+        Dim secondary As String = SignOn()
+        Dim requests As New List(Of String)
+        Dim onHelp As TELTANORClass.HelpRequestedEventHandler = Sub(a, b, k, t) requests.Add(String.Join(",", a, b, k, t))
+        AddHandler TELTANORClass.HelpRequested, onHelp
+        Dim tags As New LorroZo.clsDocumentTagProcessing()
+        tags.Add("mtus".PadRight(30) & "mtus.newlink.us.payroll".PadRight(70))
+        GetType(TELTANORGlobal).Assembly.GetType("LorroZo.modGlobal").GetField("_HELPPTAG").SetValue(Nothing, tags)
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim printed As Integer = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs).Length, 0)
+        Dim text As New Dictionary(Of String, String), rows As New List(Of String), found As New List(Of String), sockets As New List(Of String)
+        WhileShown("frmAbout", Sub(f)
+            For Each n In {"lblAppVersion", "lblConnectionID", "lblXDSVersion", "lblUsername", "lblDistSiteYear", "lblInstallType", "lblBuildDateTime"}
+                text(n) = Find(Of Control)(f, n).Text
+            Next
+            For Each n In {"optUsers", "optPatchHistory"}
+                Find(Of RadioButton)(f, n).Checked = True : text(n) = Find(Of TextBox)(f, "txtFileVersion").Text
+            Next
+            Dim files = Find(Of DataGridView)(f, "dgvFileVersion")
+            text("files") = String.Join(",", Enumerable.Range(0, files.RowCount).Select(Function(i) CStr(files.Item(0, i).Value)).OrderBy(Function(x) x))
+            Find(Of TabControl)(f, "tabAbout").SelectedIndex = 2
+            Dim us = Find(Of DataGridView)(f, "dgvUserSec")
+            For i = 0 To us.RowCount - 1 : rows.Add(Cells(us, i)) : Next
+            Find(Of TextBox)(f, "tbSearchUsersec").Text = "apent"
+            For i = 0 To us.RowCount - 1
+                If us.Rows(i).DefaultCellStyle.BackColor = Color.LightGreen Then found.Add(CStr(us.Item(0, i).Value))
+            Next
+            Find(Of Button)(f, "btnCopyVersionToClipboard").PerformClick()
+            text("clip") = Clipboard.GetText()
+            Find(Of Button)(f, "btnPrintScreen").PerformClick()
+            us.CurrentCell = us.Item(0, us.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).StartsWith("PAYROLL")).Index)
+            For Each n In {"tsmFAHELPOpenUsersec", "tsmFAHELPOpenMTUS", "tsmFAHELPOpenHelp"}
+                CType(Find(Of MenuStrip)(f, "MenuStrip1").Items(0), ToolStripMenuItem).DropDownItems(n).PerformClick()
+            Next
+            Find(Of Button)(f, "btnListSecurity").PerformClick()
+            Dim link = Find(Of LinkLabel)(f, "lnkAdditionalSockets")
+            WhileShown("frmAdditionalSocketsInfo", Sub(s)
+                Dim g = Find(Of DataGridView)(s, "TeltanorGridNET1")
+                For i = 0 To g.RowCount - 1 : sockets.Add(g.Item(0, i).Value & "=" & g.Item(1, i).Value) : Next
+                s.Close()
+            End Sub, Function() link.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)}))
+            f.Close()
+        End Sub, Function()
+            TELTANORAbout.LaunchAbout()
+            Return 0
+        End Function)
+        RemoveHandler TELTANORClass.HelpRequested, onHelp
+
+        Assert.Matches("^ Server: STANDIN 1.0 \d{4}-\d\d-\d\d", text("lblAppVersion"))
+        Assert.Matches("^Connection ID : \d{5}$", text("lblConnectionID"))
+        Assert.StartsWith("XDS: STANDIN", text("lblXDSVersion"))
+        Assert.Equal("Client User: jsmith", text("lblUsername"))
+        Assert.Equal("District: 07  Site: 001  Year: 12  GS: R  AppID:   ModuleID: ", text("lblDistSiteYear"))
+        Assert.Equal("Production", text("lblInstallType"))
+        Assert.Equal("Release build 0301 of the 12.4 line", text("lblBuildDateTime"))
+        Assert.Contains("PAYADM   Payroll administrator", text("optUsers"))
+        Assert.StartsWith("12.4.0215  Purchasing", text("optPatchHistory"))
+        Assert.Equal(",LorroZo.dll,LorroZo.Stubs.dll", text("files")) ' and the empty new row
+        ' USERSEC rows: name padded to 8, parms 1-72 with blanks as ^, then origin and name/user/district.
+        Assert.Equal({"APENTRY |Y^N^YY" & New String("^"c, 66) & "|DEFAULT |ALL 07  ", "GLDINQ  |Y^YYN^^N" & New String("^"c, 64) & "|DEFAULT |ALL 07  ",
+                      "PAYROLL |YYYYYY" & New String("^"c, 66) & "|USER    |JSMITH  "}, rows)
+        Assert.Equal({"APENTRY "}, found)
+        Assert.Contains("Client Version:", text("clip"))
+        Assert.Contains("Server Version: Server: STANDIN 1.0", text("clip"))
+        Assert.Contains("Package ClientID:000123", text("clip"))
+        Assert.Contains("PAYROLL  - YYYYYY^^^", text("clip"))
+        Assert.Equal({"open,mtus,payroll,us", "open,mtus,,", "showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
+        Assert.Contains(sockets, Function(x) x.StartsWith(secondary & "=STANDIN 1.0 20"))
+        Dim deadline = Date.Now.AddSeconds(60)
+        Do Until (Directory.Exists(pdfs) AndAlso Directory.GetFiles(pdfs).Length > printed) OrElse Date.Now > deadline
+            Threading.Thread.Sleep(500)
+        Loop
+        Assert.True(Directory.GetFiles(pdfs).Length > printed, "Print Screen sent no page to the virtual printer")
+    End Sub
+
+    <Fact>
+    Public Sub VersionInfoListsServerConnectionPackageAndUsersec()
+        SignOn()
+        Dim info As String = TELTANORExceptionReporter.GetVersionInfo()
+        Assert.Matches("Server Version: Server: STANDIN 1.0 \d{4}-", info)
+        Assert.Matches("Connection ID:\d{5}" & vbCrLf & "XDS: STANDIN", info)
+        Assert.Contains("Package Version: 12.4.0301Build Version: 03/01/2012 09:15:00", info)
+        Assert.Contains("Server:127.0.0.1" & vbCrLf, info)
+        Assert.Contains("GLDINQ   - Y^YYN^^N^^", info)
+        Assert.Contains("^^^ - DEFAULT  - ALL 07" & vbCrLf, info)
     End Sub
 
 End Class

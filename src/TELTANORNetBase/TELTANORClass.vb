@@ -25,7 +25,7 @@ Public Class TELTANORClass
     Public Shared Sub HelpFindKey(ByVal book As String, ByVal key As String, ByVal kind As String, ByRef found As String)
         For i As Integer = 0 To modGlobal._HELPPTAG.Count
             Dim t As clsDocumentTag = modGlobal._HELPPTAG(i)
-            If t IsNot Nothing AndAlso t.ID = book.ToLower AndAlso t.Tag = key.ToLower AndAlso t.TagType = kind.ToLower Then
+            If t IsNot Nothing AndAlso t.ID = book.Trim.ToLower AndAlso t.Tag = key.Trim.ToLower AndAlso t.TagType = kind.Trim.ToLower Then
                 found = t.FullTag
                 Exit Sub
             End If
@@ -40,7 +40,7 @@ Public Class TELTANORClass
 
     ''' <summary>Hands a help request on to the hosting program (HelpRequested).</summary>
     Public Shared Sub HelpAddRequest(ByVal action As String, ByVal book As String, ByVal key As String, ByVal kind As String)
-        RaiseEvent HelpRequested(action, book, key, kind)
+        RaiseEvent HelpRequested(action, book, key.Trim, kind)
     End Sub
 
 End Class
