@@ -167,6 +167,10 @@ Public Class DialogsTests
         Dim tags As New LorroZo.clsDocumentTagProcessing()
         tags.Add("mtus".PadRight(30) & "mtus.newlink.us.payroll".PadRight(70))
         GetType(TELTANORGlobal).Assembly.GetType("LorroZo.modGlobal").GetField("_HELPPTAG").SetValue(Nothing, tags)
+        Dim helpRoot As String = Path.Combine(TELTANORGlobal.TELTANORPathDataQCCUser, "data")
+        Directory.CreateDirectory(Path.Combine(helpRoot, "help"))
+        File.WriteAllText(Path.Combine(helpRoot, "help", "mtus.pdf"), "%PDF-1.4" & vbLf & "1 0 obj << /Type /Catalog >> endobj" & vbLf & "trailer << /Root 1 0 R >>" & vbLf & "%%EOF")
+        TELTANORClass.HelpReader = New LorroZo.frmHelpReader(New Form(), New ToolStripMenuItem(), tags)
         Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim printed As Integer = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs).Length, 0)
         Dim text As New Dictionary(Of String, String), rows As New List(Of String), found As New List(Of String), sockets As New List(Of String)
@@ -189,6 +193,7 @@ Public Class DialogsTests
             Find(Of Button)(f, "btnCopyVersionToClipboard").PerformClick()
             text("clip") = Clipboard.GetText()
             Find(Of Button)(f, "btnPrintScreen").PerformClick()
+            TELTANORGlobal.TELTANORPathDataRoot = helpRoot ' the help books: <data root>\help\mtus.pdf
             us.CurrentCell = us.Item(0, us.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).StartsWith("PAYROLL")).Index)
             For Each n In {"tsmFAHELPOpenUsersec", "tsmFAHELPOpenMTUS", "tsmFAHELPOpenHelp"}
                 CType(Find(Of MenuStrip)(f, "MenuStrip1").Items(0), ToolStripMenuItem).DropDownItems(n).PerformClick()
@@ -206,6 +211,9 @@ Public Class DialogsTests
             Return 0
         End Function)
         RemoveHandler TELTANORClass.HelpRequested, onHelp
+        Dim books = Find(Of TabControl)(TELTANORClass.HelpReader, "TabControl1").TabPages.Cast(Of TabPage)
+        Dim jumps = books.Select(Function(t) t.Text & ":" & t.Controls(0).GetType().BaseType.GetField("_namedDest", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.Controls(0))).ToArray()
+        TELTANORClass.HelpReader.Dispose() : TELTANORClass.HelpReader = Nothing
 
         Assert.Matches("^ Server: STANDIN 1.0 \d{4}-\d\d-\d\d", text("lblAppVersion"))
         Assert.Matches("^Connection ID : \d{5}$", text("lblConnectionID"))
@@ -225,7 +233,8 @@ Public Class DialogsTests
         Assert.Contains("Server Version: Server: STANDIN 1.0", text("clip"))
         Assert.Contains("Package ClientID:000123", text("clip"))
         Assert.Contains("PAYROLL  - YYYYYY^^^", text("clip"))
-        Assert.Equal({"open,mtus,payroll,us", "open,mtus,,", "showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
+        Assert.Equal({"mtus:mtus.newlink.us.payroll", "mtus:"}, jumps)
+        Assert.Equal({"showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
         Assert.Contains(sockets, Function(x) x.StartsWith(secondary & "=STANDIN 1.0 20"))
         Dim deadline = Date.Now.AddSeconds(60)
         Do Until (Directory.Exists(pdfs) AndAlso Directory.GetFiles(pdfs).Length > printed) OrElse Date.Now > deadline

@@ -38,9 +38,25 @@ Public Class TELTANORClass
     ''' </summary>
     Public Shared Event HelpRequested(ByVal action As String, ByVal book As String, ByVal key As String, ByVal kind As String)
 
-    ''' <summary>Hands a help request on to the hosting program (HelpRequested).</summary>
+    ''' <summary>
+    ''' The hosting program's help reader (it is built with the host's main form). Open requests
+    ''' show book.pdf from the help folder of the data root in it, at the key's jump tag.
+    ''' </summary>
+    Public Shared HelpReader As frmHelpReader
+
+    ''' <summary>
+    ''' Carries out a help request: open goes to HelpReader; showmain (the documentation menu),
+    ''' usersec (a program's security settings) and open without a reader go to the hosting
+    ''' program (HelpRequested).
+    ''' </summary>
     Public Shared Sub HelpAddRequest(ByVal action As String, ByVal book As String, ByVal key As String, ByVal kind As String)
-        RaiseEvent HelpRequested(action, book, key.Trim, kind)
+        If action = "open" AndAlso HelpReader IsNot Nothing Then
+            Dim jumpTag As String = ""
+            If key.Trim.Length > 0 Then HelpFindKey(book, key, kind, jumpTag)
+            HelpReader.ShowPDFFile(book & ".pdf", IO.Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "help"), jumpTag)
+        Else
+            RaiseEvent HelpRequested(action, book, key.Trim, kind)
+        End If
     End Sub
 
 End Class
