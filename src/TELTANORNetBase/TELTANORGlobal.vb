@@ -34,7 +34,6 @@ Public Module TELTANORGlobal
         __ClientXDSCallBack = cb
     End Sub
 
-    ' The art is kept as base64 text: a Byte() resource is not read back under Mono.
     Private ReadOnly _art As New System.Resources.ResourceManager("LorroZo.Resources", GetType(TELTANORGlobal).Assembly)
 
     Public Function GetTELTANORIcon(ByVal name As String) As Icon
