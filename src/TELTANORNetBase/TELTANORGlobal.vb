@@ -35,11 +35,11 @@ Public Module TELTANORGlobal
     End Sub
 
     Public Function GetTELTANORIcon(ByVal name As String) As Icon
-        Return New Icon(New IO.MemoryStream(CType(My.Resources.Resources.ResourceManager.GetObject(name), Byte())))
+        Return New Icon(New IO.MemoryStream(CType(My.Resources.ResourceManager.GetObject(name), Byte())))
     End Function
 
     Public Function GetTELTANORBitmap(ByVal name As String) As Image
-        Return Image.FromStream(New IO.MemoryStream(CType(My.Resources.Resources.ResourceManager.GetObject(name), Byte())))
+        Return Image.FromStream(New IO.MemoryStream(CType(My.Resources.ResourceManager.GetObject(name), Byte())))
     End Function
 
     ''' <summary>True for Nothing, empty text, or text of only spaces and NUL characters.</summary>
