@@ -107,10 +107,11 @@ Module MPlayer
     ''' <summary>Duration / time scale from the first 'mvhd' box of an MP4; 0 when there is none.</summary>
     Private Function Mp4Length(fileName As String) As Double
         Dim b() As Byte = File.ReadAllBytes(fileName)
-        For i As Integer = 0 To b.Length - 32
+        For i As Integer = 0 To b.Length - 24
             If b(i) = AscW("m") AndAlso b(i + 1) = AscW("v") AndAlso b(i + 2) = AscW("h") AndAlso b(i + 3) = AscW("d") Then
                 Dim v1 As Boolean = b(i + 4) = 1
                 Dim at As Integer = i + If(v1, 24, 16)
+                If at + If(v1, 12, 8) > b.Length Then Return 0
                 Dim scale As Double = BigEndian(b, at, 4)
                 Dim duration As Double = BigEndian(b, at + 4, If(v1, 8, 4))
                 Return If(scale > 0, duration / scale, 0)
