@@ -11,8 +11,11 @@ Namespace TELTANORNetBase
         ''' page.
         ''' </summary>
         Public Shared Sub PrintForm(ByVal TheForm As Form, ByVal FitToPage As Boolean, ByVal Landscape As Boolean)
+            ' The picture is copied from the screen, as the user sees the form.
             Dim formImage As New Bitmap(TheForm.Width, TheForm.Height)
-            TheForm.DrawToBitmap(formImage, New Rectangle(0, 0, TheForm.Width, TheForm.Height))
+            Using g As Graphics = Graphics.FromImage(formImage)
+                g.CopyFromScreen(TheForm.Location, Point.Empty, TheForm.Size)
+            End Using
             Using doc As New PrintDocument
                 doc.DocumentName = TheForm.Text
                 doc.DefaultPageSettings.Landscape = Landscape
