@@ -32,13 +32,14 @@ Public Class ExampleForm
         TELTANORGlobal.AppName = "LorroZo example"
         TELTANORGlobal.TELTANORPathDataRoot = dataDir
         TELTANORGlobal.TELTANORPathDataQCCUser = Path.Combine(Path.GetTempPath(), "LorroZoExample")
+        Directory.CreateDirectory(Path.Combine(TELTANORGlobal.TELTANORPathDataQCCUser, "temp"))
         _socket.Connect(TELTANORClass.Server, port)
         TELTANORAccountClass.SetUpWithDistrict(_acct, AccountClassValidator.GetGLDSYSDistrict(_socket, District, Year), False, "100105100")
 
         _grid.Columns.Add("Account", "Account")
         _grid.Columns.Add("Description", "Description")
         _grid.Columns.Add("Amount", "Amount")
-        _grid.Rows.Add("100-10-5100", "Office supplies", "125.00")
+        _grid.Rows.Add("100-10-5100", "Paper and pens", "125.00")
         _grid.Rows.Add("100-10-5200", "Travel (closed)", "80.50")
         _grid.Rows.Add("100-20-5100", "Books", "42.00")
 
