@@ -11,5 +11,6 @@ STORE=$(mktemp -d /tmp/lorrozo-example.XXXXXX)
 mono stubs/Server/bin/Debug/net48/LorroZo.StandInServer.exe "$PORT" "$STORE" &
 SERVER=$!
 trap 'kill $SERVER 2>/dev/null; rm -rf "$STORE"' EXIT
+trap 'exit 130' INT TERM
 until python3 -c "import socket; socket.create_connection(('127.0.0.1', $PORT))" 2>/dev/null; do sleep 0.2; done
 MONO_IOMAP=all mono examples/bin/Debug/net48/LorroZo.Example.exe "$PORT" examples/data
