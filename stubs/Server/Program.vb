@@ -1,9 +1,8 @@
 ' Stand-in for the business back-end server (GLD, AP, HRE and XDS tasks) that the LorroZo library
 ' talks to. It is not the real server: a small console program that listens on 127.0.0.1 at the
 ' port given on its command line, speaks the wire format of TELTANORSocketProxy and answers from
-' the data files in data\ (districts, accounts, field master and field values, USERSEC rows, help
-' index). Settings are kept in settings.txt and the help-use log in helplog.txt, both in the
-' folder given as the second argument (default: the program's folder).
+' the data files in data\ (districts, accounts, field master and field values, USERSEC rows).
+' Settings are kept in settings.txt and the help-use log in helplog.txt, both in the folder given as the second argument (default: the program's folder).
 '   mono LorroZo.StandInServer.exe <port> [store folder] [-stdin]
 ' With -stdin it stops when its standard input closes (so a test run that started it takes it down).
 Imports System.Net
@@ -180,15 +179,11 @@ Module Program
                 For Each row In DataFile("usersec.txt")
                     If row(0) = "*" OrElse String.Equals(row(0), user, StringComparison.OrdinalIgnoreCase) Then r.Records.Add(Fixed(row(1), 8) & Fixed(row(2), 256))
                 Next
-            Case "XDS/HL/01", "XDS/HR/01"
+            Case "XDS/HL/01"
                 SyncLock StoreLock
                     IO.File.AppendAllText(Path.Combine(StoreDir, "helplog.txt"),
-                                          Now.ToString("yyyyMMdd HHmmss") & If(cmd = "HR", " REQUEST ", " ") & String.Join(" ", Fields(data)) & vbLf)
+                                          Now.ToString("yyyyMMdd HHmmss") & " " & String.Join(" ", Fields(data)) & vbLf)
                 End SyncLock
-            Case "XDS/HK/01"
-                Dim f = Fields(data)
-                Dim hit = DataFile("helpindex.txt").FirstOrDefault(Function(h) h(0) = f(0) AndAlso h(2) = f(1) AndAlso h(1) = f(2))
-                If hit Is Nothing Then r.Status = "04" Else r.Info = hit(3)
             Case "GLD/04/06"
                 Dim d = District(CInt(data.Substring(0, 3)).ToString("00"), data.Substring(3, 4))
                 ' A district that is not on file is a complete reply with no record; 04 is
