@@ -5,7 +5,7 @@ Imports LorroZo.ConstantsAndStructures.TELTANORDataStructures
 Namespace TELTANORNetBase
 ''' <summary>
 ''' Client of the server's XDS task: the user's settings, masterfiles, the USERSEC list, the
-''' help-use log and help requests. It keeps its own socket to TELTANORClass.Server/Port. Each
+''' help-use log. It keeps its own socket to TELTANORClass.Server/Port. Each
 ''' XDS request packs its fields as a 6-digit length followed by the text.
 ''' </summary>
 Public Module QSSXDSProxy
@@ -113,7 +113,6 @@ Public Module QSSXDSProxy
         If recType IsNot Nothing Then
             Dim keyOf = Function(rec As String, f As String) CStr(CallByName(Activator.CreateInstance(recType, rec), f, CallType.Get))
             Try
-                recs = recs.OrderBy(Function(x) 0).ToList
                 For Each s In sorts.Reverse
                     If String.IsNullOrWhiteSpace(s(0)) OrElse s(0) = "NO VALUE!" Then Continue For
                     Dim field As String = s(0), numeric As Boolean = (s(1) = "False")

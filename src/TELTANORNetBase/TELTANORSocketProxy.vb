@@ -116,9 +116,10 @@ Public Class TELTANORSocketProxy
     Friend Function Request(ByVal cmd As ServerCommandInfo) As Reply
         Dim data() As Byte = Encoding.UTF8.GetBytes(If(cmd.Data, ""))
         Dim t As ServerTaskInfo = If(cmd.Task, New ServerTaskInfo)
-        Dim head As String = Fixed(t.TaskSystem, 8) & Fixed(t.TaskName, 8) & Fixed(t.TaskSection, 8) &
-                             Fixed(cmd.Command, 2) & Fixed(cmd.CommandOption, 2) & Fixed(cmd.Status, 2) & Fixed(cmd.Flag, 1) &
-                             data.Length.ToString("D9")
+        Dim head As String = GetFixedLengthString(t.TaskSystem, 8, " "c, True) & GetFixedLengthString(t.TaskName, 8, " "c, True) &
+                             GetFixedLengthString(t.TaskSection, 8, " "c, True) & GetFixedLengthString(cmd.Command, 2, " "c, True) &
+                             GetFixedLengthString(cmd.CommandOption, 2, " "c, True) & GetFixedLengthString(cmd.Status, 2, " "c, True) &
+                             GetFixedLengthString(cmd.Flag, 1, " "c, True) & data.Length.ToString("D9")
         Dim hb() As Byte = Encoding.ASCII.GetBytes(head)
         _stream.Write(hb, 0, hb.Length)
         _stream.Write(data, 0, data.Length)
@@ -146,10 +147,6 @@ Public Class TELTANORSocketProxy
             got += n
         End While
         Return buf
-    End Function
-
-    Private Shared Function Fixed(ByVal s As String, ByVal len As Integer) As String
-        Return If(s, "").PadRight(len).Substring(0, len)
     End Function
 
 End Class
