@@ -1,3 +1,5 @@
+Imports System.Net
+Imports System.Net.Sockets
 Imports LorroZo.TELTANORNetBase
 Imports LorroZo.Databases
 Imports V = LorroZo.TELTANORNetBase.AccountClassValidator.AcctClassValidationInfo.AcctClassValidations
@@ -30,6 +32,28 @@ Public Class BackEndTests
         Assert.Equal(V.AccountNotOpen, check("100105200").Info)
         Assert.Equal(V.AccountPseudoCodeNotDefined, check("200206300").Info)
         Assert.Equal("Account not on file: no such Function", check("100115100").ToString)
+
+        ' With nothing listening, and with a server that accepts and never answers, each call
+        ' returns its blank, invalid or empty result.
+        Dim silent As New TcpListener(IPAddress.Loopback, 0), dead As New TcpListener(IPAddress.Loopback, 0)
+        silent.Start() : dead.Start() : dead.Stop()
+        Dim results As New List(Of String)
+        Dim calls As New Threading.Thread(
+            Sub()
+                For Each l In {dead, silent}
+                    TELTANORClass.Port = CType(l.LocalEndpoint, IPEndPoint).Port
+                    Dim off As New TELTANORSocketProxy With {.TimeoutMilliseconds = 500}
+                    results.Add(CType(AccountClassValidator.GetGLDSYSDistrict(off, "7", "24"), GLDSYS.DISTRICT).No)
+                    results.Add(AccountClassValidator.GetAccountClassValidationInfo(off, "7", "24", "100105100").IsValidAccount.ToString)
+                    results.Add((AccountClassValidator.GetAdditionalAcctClassValidationInfo(off, "7", "24", "PO", "100205100") Is Nothing).ToString)
+                Next
+            End Sub) With {.IsBackground = True}
+        calls.Start()
+        Dim ended As Boolean = calls.Join(20000)
+        TELTANORClass.Port = StandInServer.Port
+        silent.Stop()
+        Assert.True(ended, "an account check hangs")
+        Assert.Equal({"", "False", "True", "", "False", "True"}, results)
     End Sub
 
     <Fact>

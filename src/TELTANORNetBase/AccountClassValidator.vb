@@ -543,8 +543,8 @@ Public Class AccountClassValidator
         _waitingForMasterFiles = True
 
         Try
-            ' A throw here is ignored. The loop below then ends only when _XDSCB_DoneGettingMF
-            ' clears _waitingForMasterFiles.
+            ' A throw here is ignored. GetRequestedMF tells _XDSCB in every case, so
+            ' _XDSCB_DoneGettingMF still clears _waitingForMasterFiles and the loop below ends.
             QSSXDSProxy.GetRequestedMF()
         Catch eX As Exception
 
@@ -1190,7 +1190,8 @@ Public Class AccountClassValidator
 
     ''' <summary>
     ''' Detaches every reply handler, since it cannot tell which request timed out. RemoveHandler on
-    ''' a handler that isn't attached does nothing.
+    ''' a handler that isn't attached does nothing. It then restores the socket's original callback
+    ''' and releases the waiting caller, who gets the result prepared before sending.
     ''' </summary>
     Private Shared Sub HandleTimeout(ByVal sender As Object)
         Try
@@ -1213,6 +1214,9 @@ Public Class AccountClassValidator
         Catch ex As Exception
             'No action is necessary
         End Try
+        TELTANORGlobal.RegisterSocketCallBack(OrigSocketCallback)
+        CurrSocket.MyCallBack = OrigSocketCallback
+        _IsProcessing = False
     End Sub
 
 

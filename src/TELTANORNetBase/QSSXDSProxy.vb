@@ -84,15 +84,19 @@ Public Module QSSXDSProxy
     End Sub
 
     ''' <summary>
-    ''' Fetches every queued masterfile, then tells the registered XDS callback (DoneGettingMF).
+    ''' Fetches every queued masterfile, then tells the registered XDS callback (DoneGettingMF),
+    ''' also when a fetch fails; the failure then goes on to the caller.
     ''' </summary>
     Public Sub GetRequestedMF()
         Dim requested = _requestedMF.ToArray
         _requestedMF.Clear()
-        For Each req As String() In requested
-            _retrievedMF(req(0)) = SplitReply(XDSRequest("MF", req(0), req(1)))
-        Next
-        If TELTANORGlobal.__ClientXDSCallBack IsNot Nothing Then TELTANORGlobal.__ClientXDSCallBack.MasterfilesReceived(Nothing)
+        Try
+            For Each req As String() In requested
+                _retrievedMF(req(0)) = SplitReply(XDSRequest("MF", req(0), req(1)))
+            Next
+        Finally
+            If TELTANORGlobal.__ClientXDSCallBack IsNot Nothing Then TELTANORGlobal.__ClientXDSCallBack.MasterfilesReceived(Nothing)
+        End Try
     End Sub
 
     ''' <summary>
@@ -109,15 +113,28 @@ Public Module QSSXDSProxy
         If Not _retrievedMF.ContainsKey(dataName) Then Exit Sub
         Dim recs As New List(Of String)(_retrievedMF(dataName))
         Dim recType As Type = GetType(IMasterfileRetriever).Assembly.GetType("LorroZo.Databases." & dataName)
-        Dim sorts = {New String() {sortField1, sortAlpha1}, New String() {sortField2, sortAlpha2}, New String() {sortField3, sortAlpha3}}
-        If recType IsNot Nothing Then
-            Dim keyOf = Function(rec As String, f As String) CStr(CallByName(Activator.CreateInstance(recType, rec), f, CallType.Get))
+        Dim sorts As New List(Of String())
+        For Each s As String() In New String()() {New String() {sortField1, sortAlpha1}, New String() {sortField2, sortAlpha2}, New String() {sortField3, sortAlpha3}}
+            If Not String.IsNullOrWhiteSpace(s(0)) AndAlso s(0) <> "NO VALUE!" Then sorts.Add(s)
+        Next
+        If recType IsNot Nothing AndAlso sorts.Count > 0 Then
             Try
-                For Each s In sorts.Reverse
-                    If String.IsNullOrWhiteSpace(s(0)) OrElse s(0) = "NO VALUE!" Then Continue For
-                    Dim field As String = s(0), numeric As Boolean = (s(1) = "False")
-                    recs = recs.OrderBy(Function(x) keyOf(x, field), Comparer(Of String).Create(
-                        Function(a, b) If(numeric AndAlso IsNumeric(a) AndAlso IsNumeric(b), CDec(a).CompareTo(CDec(b)), String.CompareOrdinal(a, b)))).ToList
+                Dim keys As New List(Of String())
+                For Each rec As String In recs
+                    Dim recObj As Object = Activator.CreateInstance(recType, rec)
+                    Dim k(sorts.Count - 1) As String
+                    For f As Integer = 0 To sorts.Count - 1
+                        k(f) = CStr(CallByName(recObj, sorts(f)(0), CallType.Get))
+                    Next
+                    keys.Add(k)
+                Next
+                ' An insertion sort keeps records with equal keys in the order they came.
+                For i As Integer = 1 To recs.Count - 1
+                    For j As Integer = i To 1 Step -1
+                        If CompareMFKeys(keys(j - 1), keys(j), sorts) <= 0 Then Exit For
+                        Dim k() As String = keys(j) : keys(j) = keys(j - 1) : keys(j - 1) = k
+                        Dim rec As String = recs(j) : recs(j) = recs(j - 1) : recs(j - 1) = rec
+                    Next
                 Next
             Catch ex As Exception
                 recs = New List(Of String)(_retrievedMF(dataName))
@@ -127,6 +144,20 @@ Public Module QSSXDSProxy
             dict(key & (i + 1).ToString("D5")) = recs(i)
         Next
     End Sub
+
+    ''' <summary>Compares two records' sort keys field by field; alpha "False" compares numbers by value.</summary>
+    Private Function CompareMFKeys(ByVal a() As String, ByVal b() As String, ByVal sorts As List(Of String())) As Integer
+        For f As Integer = 0 To sorts.Count - 1
+            Dim c As Integer
+            If sorts(f)(1) = "False" AndAlso IsNumeric(a(f)) AndAlso IsNumeric(b(f)) Then
+                c = CDec(a(f)).CompareTo(CDec(b(f)))
+            Else
+                c = String.CompareOrdinal(a(f), b(f))
+            End If
+            If c <> 0 Then Return c
+        Next
+        Return 0
+    End Function
 
     ''' <summary>Turns SetupMF's record texts into records of the empty instance's class.</summary>
     Public Function ReturnMFAsObjectDictionary(ByVal dict As Dictionary(Of String, Object), ByVal emptyInstance As IMasterfileRetriever, ByVal dataType As Integer) As Dictionary(Of String, IMasterfileRetriever)
