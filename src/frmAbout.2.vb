@@ -105,7 +105,7 @@ Partial Friend Class frmAbout
         sVersion = GetFieldFromPackage(TELTANORPathDataRoot & "\updates\package.txt", "$version")
         ' Drops the last two characters of the field; a value of two characters or fewer is kept
         ' whole.
-        If sVersion.Length > 2 Then sVersion = sVersion.Substring(0, sVersion.Length - 2)
+        If Len(sVersion) > 2 Then sVersion = sVersion.Substring(0, sVersion.Length - 2)
         sVersion &= "  " & GetFieldFromPackage(TELTANORPathDataRoot & "\updates\package.txt", "$Build Date and Time")
         ' This trim runs on the combined string, so it cuts the end of the build date field.
         If sVersion.Length > 2 Then sVersion = sVersion.Substring(0, sVersion.Length - 2)
@@ -202,7 +202,7 @@ Partial Friend Class frmAbout
         End If
 
         If Not String.IsNullOrEmpty(sAppSvrVersions) Then
-            sAppSvrVersions = sAppSvrVersions.Substring(0, sAppSvrVersions.Length - 1)
+            sAppSvrVersions = sAppSvrVersions.Substring(0, sAppSvrVersions.Length - 2)
             Me.lnkAdditionalSockets.Enabled = True
             ToolTip1.SetToolTip(Me.lnkAdditionalSockets, sAppSvrVersions)
         Else

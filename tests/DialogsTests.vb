@@ -210,6 +210,17 @@ Public Class DialogsTests
             TELTANORAbout.LaunchAbout()
             Return 0
         End Function)
+        ' A second About opens too, here with a data root that holds no package.txt.
+        Dim again As String = Nothing, loadErrors As New List(Of String)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) loadErrors.Add(e.Exception.Message)
+        AddHandler Application.ThreadException, onError
+        WhileShown("frmAbout", Sub(f)
+                                   again = f.Text : f.Close()
+                               End Sub, Function()
+                                            TELTANORAbout.LaunchAbout()
+                                            Return 0
+                                        End Function)
+        RemoveHandler Application.ThreadException, onError
         RemoveHandler TELTANORClass.HelpRequested, onHelp
         Dim books = Find(Of TabControl)(TELTANORClass.HelpReader, "TabControl1").TabPages.Cast(Of TabPage)
         Dim jumps = books.Select(Function(t) t.Text & ":" & t.Controls(0).GetType().BaseType.GetField("_namedDest", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.Controls(0))).ToArray()
@@ -233,6 +244,9 @@ Public Class DialogsTests
         Assert.Contains("Server Version: Server: STANDIN 1.0", text("clip"))
         Assert.Contains("Package ClientID:000123", text("clip"))
         Assert.Contains("PAYROLL  - YYYYYY^^^", text("clip"))
+        Assert.DoesNotContain(vbCr, text("clip").Replace(vbCrLf, ""))
+        Assert.EndsWith("- Build Version:   ", again)
+        Assert.Empty(loadErrors)
         Assert.Equal({"mtus:mtus.newlink.us.payroll", "mtus:"}, jumps)
         Assert.Equal({"showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
         Assert.Contains(sockets, Function(x) x.StartsWith(secondary & "=STANDIN 1.0 20"))
@@ -253,6 +267,7 @@ Public Class DialogsTests
         Assert.Contains("Server:127.0.0.1" & vbCrLf, info)
         Assert.Contains("GLDINQ   - Y^YYN^^N^^", info)
         Assert.Contains("^^^ - DEFAULT  - ALL 07" & vbCrLf, info)
+        Assert.DoesNotContain(vbCr, info.Replace(vbCrLf, ""))
     End Sub
 
 End Class

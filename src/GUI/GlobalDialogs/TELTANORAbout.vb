@@ -13,6 +13,7 @@ Public Class TELTANORAbout
 
         Try
             frmAbout.ShowDialog()
+            frmAbout.Dispose()
         Catch ex As Exception
         End Try
 

@@ -162,7 +162,7 @@ Public Class TELTANORExceptionReporter
         End If
 
         If Not String.IsNullOrEmpty(allSecondarySocketsInfo) Then
-            allSecondarySocketsInfo = allSecondarySocketsInfo.Substring(0, allSecondarySocketsInfo.Length - 1)
+            allSecondarySocketsInfo = allSecondarySocketsInfo.Substring(0, allSecondarySocketsInfo.Length - 2)
         Else
             ' Empty secondary info is replaced by a fixed message, so the secondary section below
             ' is always written.
