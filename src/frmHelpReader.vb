@@ -144,7 +144,7 @@ Public Class frmHelpReader
     ''' because each tab needs its own.
     ''' </summary>
     Public Sub ShowPDFFile(ByVal filename As String, ByVal foldername As String, Optional ByVal nameddest As String = "")
-        If Not CheckGoodPDF(Path.Combine(foldername, filename).ToLower().ToString()) Then
+        If Not CheckGoodPDF(Path.Combine(foldername, filename)) Then
             MessageBox.Show("PDF seems to have file corruption.  This may have occurred during the download.  Try downloading and opening the file again." & vbCrLf & vbCrLf, "Open PDF File", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1, "OK", "Yes", "No", "Cancel", "Abort", "Retry", "Ignore", 600, Nothing, ContentAlignment.TopLeft)
             Exit Sub
         End If
@@ -190,7 +190,7 @@ Public Class frmHelpReader
             Try
                 AcroPDFPage.Name = "AcroPDFPage"
                 AcroPDFPage.Dock = DockStyle.Fill
-                AcroPDFPage.src = Path.Combine(foldername, filename).ToLower().ToString()
+                AcroPDFPage.src = Path.Combine(foldername, filename)
             Catch ex As Exception
             End Try
             ' A named destination replaces the jump to the first page; an unknown destination is

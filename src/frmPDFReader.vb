@@ -204,7 +204,7 @@ Friend Class frmPDFReader
             Exit Sub
         End If
         ' Check if the PDF file seems to be corrupted.
-        If Not CheckGoodPDF(IO.Path.Combine(foldername, filename).ToLower.ToString) Then
+        If Not CheckGoodPDF(IO.Path.Combine(foldername, filename)) Then
             ' Reached when the file could not be opened or has no "%PDF" marker. The form is never
             ' shown in this case.
             MessageBox.Show("PDF seems to have file corruption.  This may have occurred during the download.  Try downloading and opening the file again." & vbCrLf & vbCrLf, "Open PDF File", MessageBoxButtons.OK, MessageBoxIcon.Error _
@@ -256,7 +256,7 @@ Friend Class frmPDFReader
                 ' print and navigation.
                 Me.AcroPDFPage.Name = "AcroPDFPage"
                 Me.AcroPDFPage.Dock = DockStyle.Fill
-                AcroPDFPage.src = IO.Path.Combine(foldername, filename).ToLower.ToString
+                AcroPDFPage.src = IO.Path.Combine(foldername, filename)
             Catch ex As Exception
                 'do nothing.
             End Try
