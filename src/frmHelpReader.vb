@@ -337,14 +337,14 @@ Public Class frmHelpReader
             End If
             Dim formLocation As New Point
             formLocation.X = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-TOP".ToLower(), CStr(0)))
-            ' X is kept only if it is between 1 and both the form height and the screen height.
-            ' With height 500, a stored 620 becomes 0.
-            If Me.Height - formLocation.X < 0 Or formLocation.X < 1 Or formLocation.X > Screen.PrimaryScreen.Bounds.Height Then
+            ' X is kept only if it is between 1 and both the form width and the screen width.
+            ' With width 611, a stored 620 becomes 0.
+            If Me.Width - formLocation.X < 0 Or formLocation.X < 1 Or formLocation.X > Screen.PrimaryScreen.Bounds.Width Then
                 formLocation.X = 0
             End If
             formLocation.Y = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-LEFT".ToLower(), CStr(0)))
-            ' Y is kept only if it is between 0 and both the form width and the screen width.
-            If Me.Width - formLocation.Y < 0 Or formLocation.Y < 0 Or formLocation.Y > Screen.PrimaryScreen.Bounds.Width Then
+            ' Y is kept only if it is between 0 and both the form height and the screen height.
+            If Me.Height - formLocation.Y < 0 Or formLocation.Y < 0 Or formLocation.Y > Screen.PrimaryScreen.Bounds.Height Then
                 formLocation.Y = 0
             End If
             Location = formLocation

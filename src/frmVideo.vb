@@ -260,11 +260,11 @@ Public Class frmVideo
             Dim pt As New Point
             pt.X = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-TOP".ToLower, CStr(0)))
             ' A stored position outside the checked range falls back to 0.
-            If Me.Height - pt.X < 0 Or pt.X < 1 Or pt.X > Screen.PrimaryScreen.Bounds.Height Then
+            If Me.Width - pt.X < 0 Or pt.X < 1 Or pt.X > Screen.PrimaryScreen.Bounds.Width Then
                 pt.X = 0
             End If
             pt.Y = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-LEFT".ToLower, CStr(0)))
-            If Me.Width - pt.Y < 0 Or pt.Y < 0 Or pt.Y > Screen.PrimaryScreen.Bounds.Width Then
+            If Me.Height - pt.Y < 0 Or pt.Y < 0 Or pt.Y > Screen.PrimaryScreen.Bounds.Height Then
                 pt.Y = 0
             End If
             Me.Location = pt

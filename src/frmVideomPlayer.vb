@@ -273,9 +273,9 @@ Public Class frmVideomPlayer
             theLoc = New System.Drawing.Point
             theLoc.X = SettingValue("GENERAL", "mPlayer-TOP".ToLower, CStr(0))
             ' A stored coordinate outside the checked range falls back to 0.
-            If (Me.Height - theLoc.X) < 0 Or theLoc.X < 1 Or theLoc.X > Screen.PrimaryScreen.Bounds.Height Then theLoc.X = 0
+            If (Me.Width - theLoc.X) < 0 Or theLoc.X < 1 Or theLoc.X > Screen.PrimaryScreen.Bounds.Width Then theLoc.X = 0
             theLoc.Y = SettingValue("GENERAL", "mPlayer-LEFT".ToLower, CStr(0))
-            If (Me.Width - theLoc.Y) < 0 Or theLoc.Y < 0 Or theLoc.Y > Screen.PrimaryScreen.Bounds.Width Then theLoc.Y = 0
+            If (Me.Height - theLoc.Y) < 0 Or theLoc.Y < 0 Or theLoc.Y > Screen.PrimaryScreen.Bounds.Height Then theLoc.Y = 0
             Me.Location = theLoc
         Catch ex As Exception
             MsgBox("frmvideomPlayer applysettings failed error>" & ex.Message.ToString)
