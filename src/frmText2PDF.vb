@@ -293,7 +293,7 @@ Friend Class frmText2PDF
     End Try
   End Sub
   Private Sub PrintScreen()
-
+    TELTANORNetBase.TELTANORFormPrinter.PrintForm(Me, True, True)
   End Sub
   Private Sub tsbOpenPDF_Click(sender As Object, e As EventArgs) Handles tsbOpenPDF.Click
     OpenPDF()
