@@ -5,14 +5,7 @@ Imports System.Drawing.Printing
 ''' TELTANORInstaPrint gathered, prints them and saves them to a file.
 ''' </summary>
 Public Class frmInstaPrint
-    Inherits Form
 
-    Private WithEvents rtbReport As New RichTextBox
-    Private WithEvents tsReport As New ToolStrip
-    Private WithEvents tsbPrint As New ToolStripButton("Print")
-    Private WithEvents tsbSave As New ToolStripButton("Save")
-    Private WithEvents tsbClose As New ToolStripButton("Close")
-    Private WithEvents _printDoc As New PrintDocument
     Private _parms As TELTANORInstaPrint.InstaprintParms
     Private _printLine As Integer
 
@@ -29,6 +22,7 @@ Public Class frmInstaPrint
     End Sub
 
     Private Sub New(ByVal parms As TELTANORInstaPrint.InstaprintParms)
+        InitializeComponent()
         _parms = parms
         Text = parms.Text
         If parms.Icon IsNot Nothing Then Icon = parms.Icon
@@ -38,10 +32,7 @@ Public Class frmInstaPrint
             StartPosition = FormStartPosition.Manual
             Location = parms.Location
         End If
-        rtbReport.Dock = DockStyle.Fill
-        rtbReport.ReadOnly = True
-        rtbReport.WordWrap = False
-        rtbReport.Font = If(parms.OverrideFont, New Font(FontFamily.GenericMonospace, 9))
+        If parms.OverrideFont IsNot Nothing Then rtbReport.Font = parms.OverrideFont
         If Not String.IsNullOrEmpty(parms.HTMLText) Then
             rtbReport.Text = New clsHTMLtoRTF().HTMLToText(parms.HTMLText)
         ElseIf parms.InstaprintDataArray IsNot Nothing Then
@@ -50,9 +41,6 @@ Public Class frmInstaPrint
         End If
         If parms.OverridePrintSettings IsNot Nothing Then _printDoc.DefaultPageSettings = parms.OverridePrintSettings
         _printDoc.DocumentName = parms.Text
-        tsReport.Items.AddRange({tsbPrint, tsbSave, tsbClose})
-        Controls.Add(rtbReport)
-        Controls.Add(tsReport)
     End Sub
 
     Private Sub tsbPrint_Click(sender As Object, e As EventArgs) Handles tsbPrint.Click

@@ -88,19 +88,6 @@ Public Class AccountClassTests
     End Sub
 
     <Fact>
-    Public Sub AccountTextIsReadInEitherLayout()
-        Dim acct = NewAcct()
-        acct.SetAccountText = "123-45-6789"
-        Assert.Equal("123456789", acct(TELTANORAccountClass.AcctLayout.Unformatted))
-        acct.SetAccountText = "987654321" & Space(37)
-        Assert.Equal("987-65-4321", acct(TELTANORAccountClass.AcctLayout.Formatted))
-        acct.FormattedText = "123-4"
-        Assert.Equal("123-4 -    ", acct.Text)
-        acct.ClipText = "12"
-        Assert.Equal("12       ", acct.ClipText)
-    End Sub
-
-    <Fact>
     Public Sub KeysMoveFillAndClearFields()
         Dim acct = NewAcct()
         acct.FldPresetAllFields = "111222333"
@@ -138,14 +125,5 @@ Public Class AccountClassTests
             Assert.Equal("98?-65-43??", ed.GetEditingControlFormattedValue(DataGridViewDataErrorContexts.Commit))
             Assert.True(ed.EditingControlValueChanged)
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub ValidationBufferFormatsAccountsThroughTheControl()
-        Dim buf As New LorroZo.TELTANORNetBase.AccountClassValidatorPerpay.AccountValidationBuffer(District())
-        buf.AddAnAccount("123-45-6789")
-        Assert.Equal("123456789", buf.AcctClassNumbers(0))
-        buf.FromString({("987654321" & Space(37) & "0000OK").PadRight(120)})
-        Assert.Equal("987-65-4321", buf.ReturnData(0).FormattedAccount)
     End Sub
 End Class

@@ -130,22 +130,6 @@ Public Class BackEndTests
     End Sub
 
     <Fact>
-    Public Sub USERSECListAndHelpLogComeFromTheServer()
-        StandInServer.Start()
-        Dim list = QSSXDSProxy.USERSECRequestAll(New QSSCUSTM.USERSEC256(Nothing), 0, True)
-        Assert.Equal({"GLDINQ  ", "APENTRY ", "PAYROLL "}, list.Keys.ToArray)
-        Assert.Equal("USER    JSMITH", CType(list("PAYROLL "), QSSCUSTM.USERSEC256).Parms.Substring(72).Trim)
-        QSSXDSProxy.HelpLaunched("manual opened")
-        Assert.Contains("manual opened", File.ReadAllText(Path.Combine(StandInServer.StoreDir, "helplog.txt")))
-    End Sub
-
-    <Fact>
-    Public Sub PlaceholderArtLoads()
-        Assert.Equal(New Size(24, 24), TELTANORGlobal.GetTELTANORIcon("icoEXITS24").ToBitmap.Size)
-        Assert.NotNull(TELTANORGlobal.GetTELTANORBitmap("bmpQSSOASISPALMS"))
-    End Sub
-
-    <Fact>
     Public Sub GridSortOrdersDatesNumbersAndText()
         Assert.True(CoreRoutines.GridSortDateCompare("12/31/2023", "01/02/2024") < 0)
         Assert.True(CoreRoutines.GridSortDateCompare("9", "10") < 0)

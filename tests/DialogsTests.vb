@@ -222,8 +222,7 @@ Public Class DialogsTests
                                         End Function)
         RemoveHandler Application.ThreadException, onError
         RemoveHandler TELTANORClass.HelpRequested, onHelp
-        Dim books = Find(Of TabControl)(TELTANORClass.HelpReader, "TabControl1").TabPages.Cast(Of TabPage)
-        Dim jumps = books.Select(Function(t) t.Text & ":" & t.Controls(0).GetType().BaseType.GetField("_namedDest", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.Controls(0))).ToArray()
+        Dim books = Find(Of TabControl)(TELTANORClass.HelpReader, "TabControl1").TabPages.Cast(Of TabPage).Select(Function(t) t.Text).ToArray()
         TELTANORClass.HelpReader.Dispose() : TELTANORClass.HelpReader = Nothing
 
         Assert.Matches("^ Server: STANDIN 1.0 \d{4}-\d\d-\d\d", text("lblAppVersion"))
@@ -247,7 +246,8 @@ Public Class DialogsTests
         Assert.DoesNotContain(vbCr, text("clip").Replace(vbCrLf, ""))
         Assert.EndsWith("- Build Version:   ", again)
         Assert.Empty(loadErrors)
-        Assert.Equal({"mtus:mtus.newlink.us.payroll", "mtus:"}, jumps)
+        Assert.Equal({"mtus", "mtus"}, books)
+        Assert.Contains("ShowPDF Name:mtus NamedDest:mtus.newlink.us.payroll User:jsmith", File.ReadAllText(Path.Combine(StandInServer.StoreDir, "helplog.txt")))
         Assert.Equal({"showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
         Assert.Contains(sockets, Function(x) x.StartsWith(secondary & "=STANDIN 1.0 20"))
         Dim deadline = Date.Now.AddSeconds(60)

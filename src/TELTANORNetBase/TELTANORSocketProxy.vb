@@ -40,8 +40,6 @@ Public Class TELTANORSocketProxy
 
     Public Property MyCallBack() As ISocketCallback
     Public Property ServerDataType() As Integer = TELTANORClass.ServerDataType
-    Public ReadOnly Property Server() As String = ""
-    Public ReadOnly Property Port() As Integer = 0
     ''' <summary>How long a reply may take before the request counts as timed out.</summary>
     Public Property TimeoutMilliseconds() As Integer = 30000
     Public ReadOnly Property VersionInfo() As New ServerVersionInfo
@@ -77,8 +75,6 @@ Public Class TELTANORSocketProxy
         _client.Connect(host, portNo)
         _client.ReceiveTimeout = TimeoutMilliseconds
         _stream = _client.GetStream()
-        _Server = host
-        _Port = portNo
         Dim r As Reply = Request(New ServerCommandInfo(New ServerTaskInfo("XDS", "XDS", "GENERAL"), "VR", "01", "00", "N", TELTANORClass.UserName))
         VersionInfo.VersionDetail = r.Info
         Return r.Data

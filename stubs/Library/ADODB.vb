@@ -56,8 +56,7 @@ Namespace ADODB
         End Property
 
         ''' <summary>Opens the recordset on the fields appended so far; no source is read.</summary>
-        Public Sub Open(Optional Source As Object = Nothing, Optional ActiveConnection As Object = Nothing,
-                        Optional CursorType As Integer = -1, Optional LockType As Integer = -1, Optional Options As Integer = -1)
+        Public Sub Open()
             If _state = 1 Then Throw New InvalidOperationException("The recordset is already open.")
             If _fields.Count = 0 Then Throw New InvalidOperationException("The recordset has no fields.")
             _state = 1

@@ -36,7 +36,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property UserControl As Boolean
         Public Property DefaultFilePath As String = ""
         Public Property Calculation As XlCalculation = XlCalculation.xlCalculationAutomatic
-        Public Property HasQuit As Boolean
 
         Public ReadOnly Property Version As String
             Get
@@ -51,7 +50,6 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Sub Quit()
-            HasQuit = True
             Visible = False
         End Sub
     End Class
@@ -69,12 +67,6 @@ Namespace Microsoft.Office.Interop.Excel
             _list.Add(book)
             Return book
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
 
         ''' <summary>A workbook by its 1-based position.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Workbook
@@ -110,12 +102,6 @@ Namespace Microsoft.Office.Interop.Excel
             _list.Add(Active)
             Return Active
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(Index As Object) As Worksheet
             Get

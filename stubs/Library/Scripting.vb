@@ -3,28 +3,22 @@
 Namespace Scripting
     Public Enum IOMode
         ForReading = 1
-        ForWriting = 2
-        ForAppending = 8
     End Enum
 
     Public Enum Tristate
         TristateUseDefault = -2
-        TristateTrue = -1
-        TristateFalse = 0
     End Enum
 
     Public Interface FileSystemObject
-        Function OpenTextFile(FileName As String, Optional IOMode As IOMode = IOMode.ForReading, Optional Create As Boolean = False, Optional Format As Tristate = Tristate.TristateFalse) As TextStream
+        Function OpenTextFile(FileName As String, IOMode As IOMode, Create As Boolean, Format As Tristate) As TextStream
     End Interface
 
     Public Class FileSystemObjectClass
         Implements FileSystemObject
 
-        ''' <summary>Only reading is supported; TristateTrue reads Unicode, else the system code page.</summary>
-        Public Function OpenTextFile(FileName As String, Optional IOMode As IOMode = IOMode.ForReading, Optional Create As Boolean = False, Optional Format As Tristate = Tristate.TristateFalse) As TextStream Implements FileSystemObject.OpenTextFile
-            If IOMode <> IOMode.ForReading Then Throw New NotSupportedException("Only ForReading is supported")
-            Dim enc As Text.Encoding = If(Format = Tristate.TristateTrue, Text.Encoding.Unicode, Text.Encoding.Default)
-            Return New TextStream(New StreamReader(FileName, enc))
+        ''' <summary>Opens the file for reading in the system code page (TristateUseDefault).</summary>
+        Public Function OpenTextFile(FileName As String, IOMode As IOMode, Create As Boolean, Format As Tristate) As TextStream Implements FileSystemObject.OpenTextFile
+            Return New TextStream(New StreamReader(FileName, Text.Encoding.Default))
         End Function
     End Class
 

@@ -1,8 +1,8 @@
 ' Stand-in for the external video player (mplayer in slave mode) that frmVideomPlayer runs. It
 ' decodes and shows nothing: it keeps a playback clock for the file named last on the command line
 ' (its length read from an MP4's movie header, else unknown) and answers the slave commands the
-' form sends on standard input: pause, seek, set_property volume, get_time_pos, get_time_length,
-' quit. It exits when the clock reaches the end of a file of known length.
+' form sends on standard input: pause, seek, set_property volume, get_time_pos, get_time_length.
+' It exits when the clock reaches the end of a file of known length.
 Imports System.Diagnostics
 Imports System.Globalization
 Imports System.Threading
@@ -20,20 +20,16 @@ Module MPlayer
             Select Case args(i)
                 Case "-ss" : StartAt = ParseTime(args(i + 1)) : i += 1
                 Case "-volume" : Volume = Val(args(i + 1)) : i += 1
-                Case "-endpos", "-cache", "-cache-min", "-msglevel", "-vo", "-ao", "-osdlevel", "-wid", "-softvol-max", "-sub-fuzziness" : i += 1
+                Case "-cache", "-cache-min", "-msglevel", "-vo", "-ao", "-osdlevel", "-wid", "-softvol-max", "-sub-fuzziness" : i += 1
                 Case Else
                     If Not args(i).StartsWith("-") Then fileName = args(i)
             End Select
         Next
         If Not File.Exists(fileName) Then
             Console.Error.WriteLine("File not found: '" & fileName & "'")
-            Console.WriteLine("Exiting... (End of file)")
             Return 1
         End If
         Length = Mp4Length(fileName)
-        Console.WriteLine("Playing " & fileName & ".")
-        Console.WriteLine("ID_FILENAME=" & fileName)
-        Console.WriteLine("ID_LENGTH=" & Fmt(Length, "0.00"))
         Clock.Start()
         Dim watcher As New Thread(AddressOf WatchEnd) With {.IsBackground = True}
         watcher.Start()
@@ -53,8 +49,6 @@ Module MPlayer
                             Console.WriteLine("ANS_TIME_POSITION=" & Fmt(Position(), "0.0"))
                         Case "get_time_length"
                             Console.WriteLine("ANS_LENGTH=" & Fmt(Length, "0.00"))
-                        Case "quit"
-                            Return 0
                     End Select
                 End SyncLock
             End If
@@ -68,12 +62,11 @@ Module MPlayer
         Return If(Length > 0, Math.Min(p, Length), p)
     End Function
 
-    ''' <summary>Type 0 moves by seconds, 1 goes to a percentage of the length, 2 to a second.</summary>
+    ''' <summary>Type 0 moves by seconds, 1 goes to a percentage of the length.</summary>
     Private Sub Seek(value As Double, type As Integer)
         Dim target As Double
         Select Case type
             Case 1 : target = Length * value / 100
-            Case 2 : target = value
             Case Else : target = Position() + value
         End Select
         If Length > 0 Then target = Math.Min(target, Length)
@@ -88,7 +81,6 @@ Module MPlayer
             Thread.Sleep(200)
             SyncLock Lock
                 If Length > 0 AndAlso Position() >= Length Then
-                    Console.WriteLine("Exiting... (End of file)")
                     Environment.Exit(0)
                 End If
             End SyncLock

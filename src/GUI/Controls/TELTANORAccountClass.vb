@@ -132,10 +132,6 @@ Public Class TELTANORAccountClass
         Return If(_pseudoMode OrElse f >= Count() - 1, "", _fldDelimiter(f))
     End Function
 
-    Private Function TotalLen() As Integer
-        Return AcctLen()
-    End Function
-
     Private Function FieldStart(ByVal f As Integer) As Integer
         Dim p As Integer = 0
         For i As Integer = 0 To f - 1
@@ -161,7 +157,7 @@ Public Class TELTANORAccountClass
     End Function
 
     Private Function Buffer() As String
-        Dim total As Integer = TotalLen()
+        Dim total As Integer = AcctLen()
         If _buffer.Length <> total Then _buffer = _buffer.PadRight(total).Substring(0, total)
         Return _buffer
     End Function
@@ -217,7 +213,7 @@ Public Class TELTANORAccountClass
     End Sub
 
     Private Sub PlaceCaret()
-        _pos = Math.Max(0, Math.Min(_pos, TotalLen()))
+        _pos = Math.Max(0, Math.Min(_pos, AcctLen()))
         Dim f As Integer = FieldOf(_pos)
         Try
             SelectionStart = FormattedStart(f) + (_pos - FieldStart(f))
@@ -331,7 +327,7 @@ Public Class TELTANORAccountClass
     ''' <summary>Overwrites the character at the caret and moves on; False when the field refuses it.</summary>
     Private Function TypeChar(ByVal c As Char) As Boolean
         c = Char.ToUpperInvariant(c)
-        If _pos >= TotalLen() Then Return False
+        If _pos >= AcctLen() Then Return False
         Dim numeric As Boolean = Not _pseudoMode AndAlso _fldNumeric(FieldOf(_pos))
         Dim ok As Boolean = (c >= "0"c AndAlso c <= "9"c) OrElse
             (Not numeric AndAlso c >= "A"c AndAlso c <= "Z"c) OrElse (c = "?"c AndAlso AllowQuestionMark)
@@ -409,7 +405,7 @@ Public Class TELTANORAccountClass
             Case "+"c, "="c
                 Dim f As Integer = FieldOf(_pos)
                 FillField(f)
-                If f < Count() - 1 Then MoveToField(f + 1) Else _pos = TotalLen()
+                If f < Count() - 1 Then MoveToField(f + 1) Else _pos = AcctLen()
             Case "\"c, "|"c
                 If AllowPseudo Then ToggleAccountMode()
             Case " "c

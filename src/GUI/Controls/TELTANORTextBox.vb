@@ -35,15 +35,6 @@ Public Class TELTANORTextBox
     Private _stripTabsAndNewlinesFromClipboardText As Boolean = False
     Private _stripTabsFromClipboardText As Boolean = True
 
-    Public Sub New()
-        MyBase.New()
-    End Sub
-
-    Public Sub New(ByVal ipName As String)
-        Me.New()
-        Name = ipName
-    End Sub
-
 #Region "Editable and colours"
     <Description("Indicates whether or not the control is Editable."), Category("Behavior")>
     Public Property Editable() As Boolean
@@ -340,10 +331,6 @@ Public Class TELTANORTextBox
             End With
         Catch ex As Exception
         End Try
-    End Sub
-
-    Public Sub HideAssociateLabel()
-        If _AssociateLabel IsNot Nothing Then _AssociateLabel.Visible = False
     End Sub
 #End Region
 
