@@ -4,7 +4,8 @@ Imports System.Drawing.Drawing2D            'for DashStyle
 
 Namespace GUI.Controls
 ''' <summary>
-''' Label that stores border and focus-colour settings and takes an ID from a shared counter.
+''' Label that its associate control frames on the parent, in the focus colour, while it has
+''' focus. It takes an ID from a shared counter.
 ''' </summary>
 Public Class TELTANORLabel
     Inherits Label
@@ -133,13 +134,33 @@ Public Class TELTANORLabel
         End Set
     End Property
     Protected Friend Sub GetBorderRect()
-
+        _BorderRect = Rectangle.Inflate(Me.Bounds, CInt(_BorderWidth), CInt(_BorderWidth))
     End Sub
 
     Public Sub DrawBorder()
+        If Not _WillDrawBorder Then Exit Sub
+        GetBorderRect()
+        Dim lPen As New Pen(_BorderColor, _BorderWidth)
+        lPen.DashStyle = _BorderDashStyle
+        _GPHX = Me.Parent.CreateGraphics()
+        _GPHX.DrawRectangle(lPen, _BorderRect)
+        _GPHX.Dispose()
+        lPen.Dispose()
+        Me.ForeColor = _OnFocusForeColor
+        _BorderOn = True
+        DrawStatus = True
     End Sub
 
     Public Sub EraseBorder()
+        If Not _BorderOn Then Exit Sub
+        Dim lPen As New Pen(_EraseColor, _BorderWidth)
+        _GPHX = Me.Parent.CreateGraphics()
+        _GPHX.DrawRectangle(lPen, _BorderRect)
+        _GPHX.Dispose()
+        lPen.Dispose()
+        Me.ForeColor = _DefaultForeColor
+        _BorderOn = False
+        DrawStatus = False
     End Sub
 End Class
 End Namespace
