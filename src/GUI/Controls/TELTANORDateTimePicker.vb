@@ -626,13 +626,9 @@ Partial Public Class TELTANORDateTimePicker
     Private Sub ValidateData()
         Try
             Dim lsDate As String = _MaskedTB.Text
-            ' Unparsable text, or any exception while assigning the parsed date, is handled
-            ' according to DateOnError.
-            If Not IsDate(lsDate) Then
-                HandleBadDate()
-            Else
-                Value = CDate(lsDate)
-            End If
+            ' The text is read in the CustomFormat the box is written in. Text that does not parse,
+            ' or any exception while assigning the parsed date, is handled according to DateOnError.
+            Value = Date.ParseExact(lsDate, CustomFormat, Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
             HandleBadDate()
         End Try
