@@ -132,6 +132,7 @@ Public Class TELTANORGridNET
         AlternatingRowsDefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(-1331)
 
         _GridLineColor = Me.GridColor
+        _DefaultCellStyle = Me.DefaultCellStyle.Clone
 
         SetupDefaultAccountClass()
 
@@ -1025,7 +1026,7 @@ Public Class TELTANORGridNET
     Public Sub SortByColumn(ByVal ipColumnIndex As Integer, _
                             ByVal ipSortOrder As SortOrder)
 
-        Me.Sort(Me.Columns.Item(ipColumnIndex), ipSortOrder)
+        Me.Sort(Me.Columns.Item(ipColumnIndex), If(ipSortOrder = SortOrder.Descending, ComponentModel.ListSortDirection.Descending, ComponentModel.ListSortDirection.Ascending))
 
     End Sub
 
