@@ -57,7 +57,7 @@ Friend Class frmPrintOptions
         With cmbNoOfCopies
             Dim MaxCopies As Integer, I As Integer
 
-            MaxCopies = _CallerForm.grdPrint.getPrinterSettings().MaximumCopies
+            MaxCopies = Math.Max(1, _CallerForm.grdPrint.getPrinterSettings().MaximumCopies)
 
             .Items.Clear()
             ' Item I-1 holds the text of I. For example, with MaximumCopies of 3 the items are
