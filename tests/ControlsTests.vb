@@ -89,6 +89,12 @@ Public Class ControlsTests
             d.DateOnError = E.TELTANORDateOnErrorSpecs.BadDateToBlank
             d.MaskedTB.Text = "13/45/2023" : f.ValidateChildren()
             Assert.Equal(TELTANORDateTimePicker.ZERO_DATE, d.DateOnScreen)
+            d.DateTimeFormat = E.TELTANORDateTimeFormat.DD_MM_YY
+            d.MaskedTB.Text = "25/03/2024 10:30" : f.ValidateChildren()
+            Assert.Equal(New Date(2024, 3, 25, 10, 30, 0), d.Value)
+            d.DateTimeFormat = E.TELTANORDateTimeFormat.yy_MM_dd
+            d.MaskedTB.Text = "24/03/16" : f.ValidateChildren()
+            Assert.Equal(New Date(2024, 3, 16), d.Value)
             d.Editable = False
             Assert.True(d.MaskedTB.ReadOnly)
             Assert.Equal("03/15/2024", TELTANORDateTimePicker.GetDateInTELTANORStandardFormat(New Date(2024, 3, 15), True))
@@ -110,6 +116,10 @@ Public Class ControlsTests
             Assert.Equal(CharacterCasing.Upper, t.CharacterCasing)
             Fire(t, "OnEnter", EventArgs.Empty)
             Assert.Equal(t.BackColorOnFocus, t.BackColor)
+            Dim l = t.AssociateLabel, s As New Bitmap(4, l.Height)
+            Using g = Graphics.FromImage(s) : g.CopyFromScreen(f.PointToScreen(New Point(l.Left - 4, l.Top)), Point.Empty, s.Size) : End Using
+            Assert.Equal(l.OnFocusForeColor, l.ForeColor) ' caption coloured and framed just left of it
+            Assert.True(Enumerable.Range(0, 4).Any(Function(x) s.GetPixel(x, l.Height \ 2).ToArgb() = l.BorderColor.ToArgb()), "no border")
             Fire(t, "OnLeave", EventArgs.Empty)
             Assert.Equal(Color.White.ToArgb(), t.BackColor.ToArgb())
             t.Editable = False

@@ -66,6 +66,20 @@ Public Class GridOutputTests
         Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
     End Function
 
+    Private Shared Function PdfCount() As Integer
+        Return If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf").Length, 0)
+    End Function
+
+    ''' <summary>Waits up to 30 s for the PDF printer to write a file past the before count.</summary>
+    Private Shared Sub AssertNewPdf(before As Integer)
+        Dim waited As Integer = 0
+        While waited < 30000 AndAlso PdfCount() <= before
+            Threading.Thread.Sleep(250)
+            waited += 250
+        End While
+        Assert.True(PdfCount() > before, "no PDF from the printer")
+    End Sub
+
     <Fact>
     Public Sub PrintsPreviewsAndCountsASmallGrid()
         Dim g As TELTANORGridNET = ThreeRows()
@@ -73,14 +87,9 @@ Public Class GridOutputTests
             host.Controls.Add(g)
             host.Show()
             Assert.Equal(1, g.CalculatePageCount(False))
-            Dim before As Integer = If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf").Length, 0)
+            Dim before As Integer = PdfCount()
             g.PrintGrid("Small grid", False)
-            Dim waited As Integer = 0
-            While waited < 30000 AndAlso Not (Directory.Exists(PdfFolder) AndAlso Directory.GetFiles(PdfFolder, "*.pdf").Length > before)
-                Threading.Thread.Sleep(250)
-                waited += 250
-            End While
-            Assert.True(Directory.GetFiles(PdfFolder, "*.pdf").Length > before, "no PDF from the printer")
+            AssertNewPdf(before)
             Dim previewed As Boolean = False
             Drive(Sub() g.PrintPreview("Small grid", True), [Step]("PrintPreviewDialog", Sub(f)
                                                                                              previewed = True
@@ -107,6 +116,7 @@ Public Class GridOutputTests
         Dim g As TELTANORGridNET = ThreeRows()
         Dim startedBefore As Integer = Excel.Application.Started.Count
         Dim pdfInput As String = Nothing
+        Dim before As Integer = PdfCount()
         Drive(Sub() g.OutputGrid(),
               [Step]("frmPrintGrid", Sub(f) Tool(f, "tsbOpenInExcel")),
               [Step]("frmPrintOptions", Sub(f)
@@ -133,6 +143,8 @@ Public Class GridOutputTests
                                         pdfInput = Find(Of TextBox)(f, "txtInputFileName").Text
                                         f.Close()
                                     End Sub),
+              [Step]("frmPrintGrid", Sub(f) Tool(f, "tsbPrint")),
+              [Step]("frmPrintOptions", Sub(f) Find(Of Button)(f, "OK_Button").PerformClick()),
               [Step]("frmPrintGrid", Sub(f) f.Close()))
 
         ' Excel: the chosen columns, headers in row 1, data from row 2.
@@ -150,6 +162,8 @@ Public Class GridOutputTests
         ' PDF: frmText2PDF gets the comma-delimited text file with headers.
         Assert.StartsWith(_dir, pdfInput)
         Assert.Equal({"Name,Code,Amount", "Ann,A1,12.5"}, File.ReadAllLines(pdfInput).Take(2).ToArray())
+        ' Printer: the CUPS-PDF printer writes a PDF.
+        AssertNewPdf(before)
     End Sub
 
     <Fact>
@@ -195,9 +209,12 @@ Public Class GridOutputTests
         g.Columns(2).DisplayIndex = 0
         g.Columns(1).Visible = False
         g.Rows(0).Cells(0).Value = "Smith, Ann"
+        g.SortByColumn(0, SortOrder.Ascending)
+        g.ChangeAColumnsBackColor(0, Color.Red) : g.RemoveAColumnsBackColor(0)
+        Assert.Equal(g.DefaultCellStyle.BackColor, g.Columns(0).DefaultCellStyle.BackColor)
         Dim txt As String = _dir & "order.txt"
         TELTANORGridNET.ExportToFile(txt, g, True, ",")
-        Assert.Equal({"Amount,Name", "12.5,Smith Ann"}, File.ReadAllLines(txt).Take(2).ToArray())
+        Assert.Equal({"Amount,Name", "1234.5,Bob", "7,Cy", "12.5,Smith Ann"}, File.ReadAllLines(txt))
     End Sub
 
     <Fact>
