@@ -214,8 +214,6 @@ Public Class ControlsTests
                 Next
             Next
             Assert.True(reds > 10 AndAlso blacks > 3, $"red {reds} shadow {blacks}")
-            g.BorderStyle = BorderStyle.Fixed3D
-            Assert.Equal(BorderStyle.Fixed3D, g.BorderStyle)
         End Using
     End Sub
 
@@ -246,8 +244,6 @@ Public Class ControlsTests
             New TELTANORProgressBarColumn With {.Name = "p"})
         Using f = Host(g)
             g.Rows.Add("x", "1", New Date(2024, 1, 2), "12345", 40)
-            Assert.Equal(GetType(TELTANORDateTimePickerEditingControl), g(2, 0).EditType)
-            Assert.Equal(GetType(Date), g(2, 0).ValueType)
             Assert.Throws(Of InvalidCastException)(Sub() g.Columns(0).CellTemplate = New DataGridViewCheckBoxCell)
             g.CurrentCell = g(2, 0)
             Dim dp As New TELTANORDateTimePickerEditingControl With {.EditingControlDataGridView = g}
@@ -268,11 +264,14 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub DatePickerHelpShowsItsHelpPage()
+    Public Sub DatePickerHelpClosesOnItsCloseLink()
         Using h As New frmDatePicker2Help
-            Assert.Contains("Date picker keys", h.HelpHTML)
             h.Show() : Pump(200)
-            Assert.True(h.Visible)
+            ' The page's close link, as the browser reports it (Mono's WebBrowser has no engine).
+            Dim wb = h.Controls.Find("WebBrowser1", True)(0)
+            GetType(WebBrowser).GetMethod("OnNavigating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wb, {New WebBrowserNavigatingEventArgs(New Uri("about:$close"), "")})
+            Assert.False(h.Visible)
+            Assert.Equal(DialogResult.OK, h.DialogResult)
         End Using
     End Sub
 

@@ -200,7 +200,7 @@ Partial Public Class TELTANORDateTimePicker
             ' If you change only the format, but leave the date intact(for example, from mm/dd/yyyy to
             '    dmy) the control display will get garbled.  For example "31/01/2001 12:31:00 AM".
             '    This is because the _MaskedTB.Text did not get cleared.  It is thus necessary to
-            '    set _MaskedTB.Text to nothing in order to prevent this from happening.
+            '    clear _MaskedTB.Text (set it to an empty string) in order to prevent this from happening.
             _DateTimeFormat = Value
             With _MaskedTB
                 .Text = String.Empty
