@@ -69,8 +69,7 @@ Public Class DISTRICT
             _fieldId(i) = r.Take(4)
             _fieldLen(i) = r.TakeInt(2)
             ' The delimiter may itself be a space, so it is kept untrimmed.
-            _fieldDelim(i) = record.PadRight(SIZE).Substring(39 + i * 8 + 6, 1)
-            r.Take(1)
+            _fieldDelim(i) = r.Take(1, False)
             _fieldType(i) = r.Take(1)
         Next
     End Sub

@@ -9,7 +9,7 @@ End Interface
 
 ''' <summary>
 ''' Cuts a fixed-width record into fields: each Take returns the next len characters, trimmed on
-''' the right. A short or Nothing record reads as blanks.
+''' the right unless trim is False. A short or Nothing record reads as blanks.
 ''' </summary>
 Friend Class FixedRecordReader
     Private ReadOnly _rec As String
@@ -17,10 +17,10 @@ Friend Class FixedRecordReader
     Public Sub New(ByVal record As String, ByVal size As Integer)
         _rec = If(record, "").PadRight(size)
     End Sub
-    Public Function Take(ByVal len As Integer) As String
-        Dim s As String = _rec.Substring(_pos, len).TrimEnd()
+    Public Function Take(ByVal len As Integer, Optional ByVal trim As Boolean = True) As String
+        Dim s As String = _rec.Substring(_pos, len)
         _pos += len
-        Return s
+        Return If(trim, s.TrimEnd(), s)
     End Function
     Public Function TakeInt(ByVal len As Integer) As Integer
         Dim v As Integer = 0

@@ -140,27 +140,27 @@ Public Class TELTANORLabel
     Public Sub DrawBorder()
         If Not _WillDrawBorder Then Exit Sub
         GetBorderRect()
-        Dim lPen As New Pen(_BorderColor, _BorderWidth)
-        lPen.DashStyle = _BorderDashStyle
-        _GPHX = Me.Parent.CreateGraphics()
-        _GPHX.DrawRectangle(lPen, _BorderRect)
-        _GPHX.Dispose()
-        lPen.Dispose()
-        Me.ForeColor = _OnFocusForeColor
-        _BorderOn = True
-        DrawStatus = True
+        FrameBorder(_BorderColor, _BorderDashStyle, _OnFocusForeColor, True)
     End Sub
 
     Public Sub EraseBorder()
         If Not _BorderOn Then Exit Sub
-        Dim lPen As New Pen(_EraseColor, _BorderWidth)
-        _GPHX = Me.Parent.CreateGraphics()
-        _GPHX.DrawRectangle(lPen, _BorderRect)
-        _GPHX.Dispose()
-        lPen.Dispose()
-        Me.ForeColor = _DefaultForeColor
-        _BorderOn = False
-        DrawStatus = False
+        FrameBorder(_EraseColor, DashStyle.Solid, _DefaultForeColor, False)
+    End Sub
+
+    ''' <summary>
+    ''' Draws _BorderRect on the parent with a pen of _BorderWidth, sets the caption colour and
+    ''' keeps whether the border is on.
+    ''' </summary>
+    Private Sub FrameBorder(ByVal penColor As Color, ByVal dash As DashStyle, ByVal textColor As Color, ByVal isOn As Boolean)
+        Using lPen As New Pen(penColor, _BorderWidth) With {.DashStyle = dash}
+            _GPHX = Me.Parent.CreateGraphics()
+            _GPHX.DrawRectangle(lPen, _BorderRect)
+            _GPHX.Dispose()
+        End Using
+        Me.ForeColor = textColor
+        _BorderOn = isOn
+        DrawStatus = isOn
     End Sub
 End Class
 End Namespace
