@@ -26,13 +26,6 @@ Public Class AccountClassTests
         Next
     End Sub
 
-    Private Shared Sub Pump()
-        For i As Integer = 1 To 10
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Next
-    End Sub
-
     Private Shared Function ShowOnForm(ctl As Control) As Form
         Dim f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Point(0, 0)}
         f.Controls.Add(ctl)

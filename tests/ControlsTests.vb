@@ -9,11 +9,6 @@ Public Class ControlsTests
         c.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {args.GetType()}, Nothing).Invoke(c, {args})
     End Sub
 
-    Private Shared Sub Pump(Optional ms As Integer = 50)
-        Dim t = Date.Now.AddMilliseconds(ms)
-        Do : Application.DoEvents() : Threading.Thread.Sleep(5) : Loop While Date.Now < t
-    End Sub
-
     Private Shared Function Host(ParamArray cs As Control()) As Form
         Dim f As New Form With {.Size = New Size(500, 400), .StartPosition = FormStartPosition.Manual}
         f.Controls.AddRange(cs)

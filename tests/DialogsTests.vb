@@ -171,8 +171,7 @@ Public Class DialogsTests
         Directory.CreateDirectory(Path.Combine(helpRoot, "help"))
         File.WriteAllText(Path.Combine(helpRoot, "help", "mtus.pdf"), "%PDF-1.4" & vbLf & "1 0 obj << /Type /Catalog >> endobj" & vbLf & "trailer << /Root 1 0 R >>" & vbLf & "%%EOF")
         TELTANORClass.HelpReader = New LorroZo.frmHelpReader(New Form(), New ToolStripMenuItem(), tags)
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim printed As Integer = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs).Length, 0)
+        Dim printed As Integer = PdfCount()
         Dim text As New Dictionary(Of String, String), rows As New List(Of String), found As New List(Of String), sockets As New List(Of String)
         WhileShown("frmAbout", Sub(f)
             For Each n In {"lblAppVersion", "lblConnectionID", "lblXDSVersion", "lblUsername", "lblDistSiteYear", "lblInstallType", "lblBuildDateTime"}
@@ -250,11 +249,7 @@ Public Class DialogsTests
         Assert.Contains("ShowPDF Name:mtus NamedDest:mtus.newlink.us.payroll User:jsmith", File.ReadAllText(Path.Combine(StandInServer.StoreDir, "helplog.txt")))
         Assert.Equal({"showmain,,,", "usersec,,lorrozo,"}, requests) ' the product the library reports
         Assert.Contains(sockets, Function(x) x.StartsWith(secondary & "=STANDIN 1.0 20"))
-        Dim deadline = Date.Now.AddSeconds(60)
-        Do Until (Directory.Exists(pdfs) AndAlso Directory.GetFiles(pdfs).Length > printed) OrElse Date.Now > deadline
-            Threading.Thread.Sleep(500)
-        Loop
-        Assert.True(Directory.GetFiles(pdfs).Length > printed, "Print Screen sent no page to the virtual printer")
+        AssertNewPdf(printed, 60, "Print Screen sent no page to the virtual printer")
     End Sub
 
     <Fact>

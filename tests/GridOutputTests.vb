@@ -62,23 +62,6 @@ Public Class GridOutputTests
         Return DirectCast(app.Workbooks(book).ActiveSheet, Excel.Worksheet)
     End Function
 
-    Private Shared Function PdfFolder() As String
-        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-    End Function
-
-    Private Shared Function PdfCount() As Integer
-        Return If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf").Length, 0)
-    End Function
-
-    ''' <summary>Waits up to 30 s for the PDF printer to write a file past the before count.</summary>
-    Private Shared Sub AssertNewPdf(before As Integer)
-        Dim waited As Integer = 0
-        While waited < 30000 AndAlso PdfCount() <= before
-            Threading.Thread.Sleep(250)
-            waited += 250
-        End While
-        Assert.True(PdfCount() > before, "no PDF from the printer")
-    End Sub
 
     <Fact>
     Public Sub PrintsPreviewsAndCountsASmallGrid()
