@@ -264,25 +264,25 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Font As Font
             Get
-                Dim f As Font = Nothing
-                If Not Sheet.Fonts.TryGetValue(Key, f) Then
-                    f = New Font()
-                    Sheet.Fonts(Key) = f
-                End If
-                Return f
+                Return Kept(Sheet.Fonts)
             End Get
         End Property
 
         Public ReadOnly Property Interior As Interior
             Get
-                Dim i As Interior = Nothing
-                If Not Sheet.Interiors.TryGetValue(Key, i) Then
-                    i = New Interior()
-                    Sheet.Interiors(Key) = i
-                End If
-                Return i
+                Return Kept(Sheet.Interiors)
             End Get
         End Property
+
+        ''' <summary>This range's entry in one of the sheet's tables, made on first use.</summary>
+        Private Function Kept(Of T As New)(table As Dictionary(Of String, T)) As T
+            Dim v As T = Nothing
+            If Not table.TryGetValue(Key, v) Then
+                v = New T()
+                table(Key) = v
+            End If
+            Return v
+        End Function
 
         Public ReadOnly Property Rows As Range
             Get
