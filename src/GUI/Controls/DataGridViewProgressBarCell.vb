@@ -15,9 +15,13 @@ Public Class TELTANORProgressBarCell
     End Sub
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
-        ' CStr(Nothing) gives an empty string, so a cell with no value makes Integer.Parse throw
-        ' FormatException when editing starts.
-        CType(DataGridView.EditingControl, TELTANORProgressBarEditingControl).Value = Integer.Parse(CStr(Value))
+        ' A cell with no value, an empty value or a database null starts the bar at the
+        ' default new-row value.
+        If Value Is Nothing OrElse TypeOf Value Is DBNull OrElse CStr(Value) = "" Then
+            CType(DataGridView.EditingControl, TELTANORProgressBarEditingControl).Value = CInt(DefaultNewRowValue)
+        Else
+            CType(DataGridView.EditingControl, TELTANORProgressBarEditingControl).Value = Integer.Parse(CStr(Value))
+        End If
     End Sub
     Public Overrides ReadOnly Property EditType() As Type
         Get
@@ -48,7 +52,7 @@ Public Class TELTANORProgressBarColumn
             Return MyBase.CellTemplate
         End Get
         Set(ByVal value As DataGridViewCell)
-            If Not value Is Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(TELTANORProgressBarCell)) Then
+            If Not value Is Nothing AndAlso Not GetType(TELTANORProgressBarCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a TELTANORProgressBarCell")
             End If
             MyBase.CellTemplate = value
