@@ -10,9 +10,10 @@ Public Class QSSPDFControlServer
     ''' </summary>
     Shared Sub New()
         Try
-            Dim pdfControl As New AxAcroPDF
-            _Adobe_Found = True
-            pdfControl.Handle.ToString()
+            Using pdfControl As New AxAcroPDF
+                _Adobe_Found = True
+                pdfControl.Handle.ToString()
+            End Using
         Catch ex As Exception
             _Adobe_Found = False
         End Try
