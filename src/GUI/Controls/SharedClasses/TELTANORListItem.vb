@@ -13,9 +13,9 @@ Public Class TELTANORListItem
     Private _ListItemObject As New Object
     Private _ListItemTag As New Object
     ''' <summary>
-    ''' Starts as a one-character string, not Nothing, until a constructor replaces it.
+    ''' Starts as Nothing until a constructor replaces it.
     ''' </summary>
-    Private _CustomString As New String(New Char, 1)
+    Private _CustomString As String = Nothing
     Private _ListItemTagString As New String(New Char, 1)
     Private Shared _InstanceCount As Long
     Private ReadOnly _ID As Long
