@@ -83,8 +83,8 @@ Public Class TELTANORAccountClassCell
 
         If ctl IsNot Nothing Then
 
-            ' A Static local in an instance method is kept per cell, so only this cell's first
-            ' edit skips copying its stored Value into the control.
+            ' A Static local in an instance method is kept per cell, and every edit copies its
+            ' stored Value into the control after InitMe.
             Static bFirstRun As Boolean = True
 
             If bFirstRun Then
@@ -92,6 +92,10 @@ Public Class TELTANORAccountClassCell
 
                 'We need this or flipping among different accounts
                 InitMe(ctl)
+
+                If Me.Value IsNot Nothing Then
+                    ctl.FormattedText = Me.Value.ToString
+                End If
             Else
                 InitMe(ctl)
 
@@ -271,7 +275,7 @@ Public Class TELTANORAccountClassColumn
         End Get
         Set(ByVal value As DataGridViewCell)
             ' Ensure that the cell used for the template is a TELTANORAccountClassCell.
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(TELTANORAccountClassCell)) Then
+            If value IsNot Nothing AndAlso Not GetType(TELTANORAccountClassCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a AccountClassCell")
             End If
             MyBase.CellTemplate = value
@@ -444,8 +448,8 @@ Public Class TELTANORAccountClassEditingControl
     ''' </summary>
     ''' <seealso cref="EditingControlValueChanged"/>
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
-        ' Text can change before the grid is set. The exception is swallowed, which also skips
-        ' MyBase.OnTextChanged.
+        ' Text can change before the grid is set. The exception is swallowed, and
+        ' MyBase.OnTextChanged still runs afterwards.
         Try
 
 
@@ -453,10 +457,10 @@ Public Class TELTANORAccountClassEditingControl
             ' have changed.
             valueIsChanged = True
             Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
-            MyBase.OnTextChanged(e)
         Catch ex As Exception
 
         End Try
+        MyBase.OnTextChanged(e)
     End Sub
 
     ''' <summary>
