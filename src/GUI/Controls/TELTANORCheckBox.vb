@@ -78,14 +78,25 @@ Public Class TELTANORCheckBox
         End If
 
     End Sub
+
+    Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        Me._WillRevertValue = Not Me.Editable
+        MyBase.OnClick(e)
+        Me._WillRevertValue = False
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        Me._WillRevertValue = False
+    End Sub
 #End Region
 
 #Region " Event Handlers "
 
     ''' <summary>
-    ''' A mouse press on a non-editable box arms a one-shot revert of the click's toggle. Keyboard
-    ''' and code changes never set this flag, and an armed flag reverts the next change, whatever
-    ''' its source.
+    ''' A mouse press or click (mouse or keyboard) on a non-editable box arms a one-shot revert of
+    ''' the click's toggle; the flag is cleared when the click or mouse release ends. Code changes
+    ''' never set this flag, and an armed flag reverts the next change, whatever its source.
     ''' </summary>
     Private Sub TELTANORCheckBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         _WillRevertValue = Not Me.Editable
