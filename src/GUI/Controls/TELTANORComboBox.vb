@@ -364,7 +364,7 @@ Partial Public Class TELTANORComboBox
         End Get
         Set(ByVal value As TELTANOREnumerations.TELTANORCaptionlabelPosition)
             _AssociateLabelPosition = value
-            If _AssociateLabel Is Nothing = False Then
+            If _HasAssociateLabel AndAlso _AssociateLabel IsNot Nothing Then
                 'Added block  08/2011
                 Try
                     ShowAssociateLabel(value)
@@ -467,7 +467,7 @@ Partial Public Class TELTANORComboBox
 
         For Each objItem As SharedClasses.TELTANORListItem In _ListItemObjects
             ' Matches by text, so different objects with the same ToString count as the same item.
-            If objItem.ListItemObject.ToString = theItem.ToString Then
+            If objItem.ListItemObject IsNot Nothing AndAlso objItem.ListItemObject.ToString = theItem.ToString Then
                 Return True
             End If
         Next
@@ -549,7 +549,7 @@ Partial Public Class TELTANORComboBox
         End If
 
         For Each objItem As SharedClasses.TELTANORListItem In _ListItemObjects
-            If objItem.ListItemTag.ToString = theTag Then
+            If objItem.ListItemTag IsNot Nothing AndAlso objItem.ListItemTag.ToString = theTag Then
                 Return True
             End If
         Next
@@ -697,7 +697,7 @@ Partial Public Class TELTANORComboBox
 
 #Region "Show/Hide Label Section : showAssociateLabel, ShowAssociateLabel(Enum)"
     Public Sub ShowAssociateLabel()
-        If Me.Parent Is Nothing OrElse _AssociateLabel Is Nothing Then
+        If Me.Parent Is Nothing OrElse _AssociateLabel Is Nothing OrElse (_PositionRecorded AndAlso _GrowToFit = TELTANOREnumerations.TELTANORControlGrowToFitSpecs.teltanorControlGrowOverAssociateLabel) Then
             Exit Sub
         End If
 
@@ -892,6 +892,7 @@ Partial Public Class TELTANORComboBox
                 If _PositionRecorded = False Then
                     _OriginalLocation = Me.Location
                     _OriginalSize = Me.Size
+                    _PositionRecorded = True
 
                     'Added block 08/2011
                     If _GrowToFit = TELTANOREnumerations.TELTANORControlGrowToFitSpecs.teltanorControlGrowOverAssociateLabel Then
@@ -925,6 +926,7 @@ Partial Public Class TELTANORComboBox
         'Dispose of the allocated variables
         lGraphic.Dispose()
         lBmp.Dispose()
+        lFont.Dispose()
         'End of dispose
     End Sub
 
@@ -1088,10 +1090,10 @@ Partial Public Class TELTANORComboBox
 
     End Sub
     Private Sub TELTANORComboBox_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
-        If _AssociateLabel IsNot Nothing Then
+        If _AssociateLabel IsNot Nothing AndAlso Disposing Then
             _AssociateLabelAdded = False
-            ' The label belongs to the parent's control collection but is disposed together with
-            ' this control's handle.
+            ' The label belongs to the parent's control collection and is disposed together with
+            ' this control, not when only its handle goes (a closed dialog, a recreated handle).
             _AssociateLabel.Dispose()
         End If
     End Sub
