@@ -24,7 +24,9 @@ Public Class TELTANORCommandButton
     Private _DisabledImage As Image
     Private _EnabledImage As Image
     Private _EnabledImageFileName As String
+    Private _LoadedEnabledImage As Image
     Private _DisabledImageFileName As String
+    Private _LoadedDisabledImage As Image
     Private _HighlightOnMouseHover As Boolean
     Private _HighlightColor As Color
     Private _HighlightWidth As Single
@@ -140,6 +142,7 @@ Public Class TELTANORCommandButton
 
                 ' Nothing clears the enabled image. If loading fails, the error is swallowed: the
                 ' new file name is kept but the image stays as it was.
+                Dim oldImage As Image = _EnabledImage
                 If Not _EnabledImageFileName Is Nothing Then
                     _EnabledImage = Image.FromFile(_EnabledImageFileName)
                 Else
@@ -149,6 +152,11 @@ Public Class TELTANORCommandButton
                 If Me.Enabled Then
                     Me.BackgroundImage = _EnabledImage
                 End If
+
+                If oldImage IsNot Nothing AndAlso oldImage Is _LoadedEnabledImage Then
+                    oldImage.Dispose()
+                End If
+                _LoadedEnabledImage = _EnabledImage
 
             Catch ex As Exception
 
@@ -180,7 +188,10 @@ Public Class TELTANORCommandButton
                 ' Unlike the enabled setter, Nothing leaves the current disabled image in place.
                 ' Going through DisabledImage also updates the background when disabled.
                 If Not _DisabledImageFileName Is Nothing Then
+                    Dim oldImage As Image = _DisabledImage
                     Me.DisabledImage = Image.FromFile(_DisabledImageFileName)
+                    If oldImage IsNot Nothing AndAlso oldImage Is _LoadedDisabledImage Then oldImage.Dispose()
+                    _LoadedDisabledImage = _DisabledImage
                 End If
 
 
@@ -237,6 +248,7 @@ Public Class TELTANORCommandButton
             gr.DrawLines(p, ipPoints)
 
             p.Dispose()
+            gr.Dispose()
 
         End If
 
