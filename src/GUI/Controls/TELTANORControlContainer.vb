@@ -51,7 +51,7 @@ Public Class TELTANORControlContainer
         End If
 
 
-        For i As Integer = 0 To _UIControls.Length - 1
+        For i As Integer = 0 To _RowCount - 1
             str.AppendLine()
             str.Append(_UIControls(i).toString)
         Next
@@ -73,7 +73,7 @@ Public Class TELTANORControlContainer
                 ReDim Preserve _UIControls(_RowCount)
             End If
 
-            _UIControls(_UIControls.Length - 1) = Cont
+            _UIControls(_RowCount) = Cont
 
 
             Dim PtLoc As Point = _UIControls(_RowCount - 1).Location
@@ -117,13 +117,13 @@ Public Class TELTANORControlContainer
                 ReDim Preserve _UIControls(_RowCount)
             End If
 
-            _UIControls(_UIControls.Length - 1) = Cont
+            _UIControls(_RowCount) = Cont
 
             Dim PtLoc As New Point
             PtLoc = _UIControls(_RowCount - 1).Location
-            ' This offset uses the height of the control being added plus Spacing, measured from
+            ' This offset uses the height of the previous row plus Spacing, measured from
             ' the previous row's top.
-            PtLoc.Y += Cont.Height + Spacing
+            PtLoc.Y += _UIControls(_RowCount - 1).Height + Spacing
             Cont.Location = PtLoc
 
         End If
