@@ -157,13 +157,12 @@ Namespace GUI.Controls
             ' Notify the DataGridView that the contents of the cell
             ' have changed.
             MyBase.OnTextChanged(e)
-            ' The flag is set on every text change, and the text is also written straight into the
-            ' grid's current cell. The cell therefore follows each keystroke, not only the final
-            ' commit.
+            ' The flag is set on every text change, and the grid is told the current cell is
+            ' dirty. The cell value is only updated when the edit is committed.
             Me.EditingControlValueChanged = True
 
             If Not Me.EditingControlDataGridView Is Nothing Then
-                Me.EditingControlDataGridView.CurrentCell.Value = Me.Text
+                Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
             End If
 
         End Sub
