@@ -10,12 +10,12 @@ Public Class TELTANORDatePickerCell
         ' The cast relies on the grid having created the type from EditType. The base call has to
         ' run first.
         Dim ctl As TELTANORDateTimePickerEditingControl = CType(Me.DataGridView.EditingControl, TELTANORDateTimePickerEditingControl)
-        ' Only values that convert to a date are copied. Otherwise the picker keeps whatever value
-        ' it had.
-        If Me.Value IsNot Nothing Then
-            If IsDate(Me.Value) Then
-                ctl.Value = CDate(Me.Value)
-            End If
+        ' Only values that convert to a date are copied. Otherwise the picker is reset to the
+        ' current date.
+        If Me.Value IsNot Nothing AndAlso IsDate(Me.Value) Then
+            ctl.Value = CDate(Me.Value)
+        Else
+            ctl.Value = Date.Now
         End If
     End Sub
     Public Overrides ReadOnly Property EditType As Type
