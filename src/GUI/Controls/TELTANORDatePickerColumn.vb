@@ -13,9 +13,9 @@ Public Class TELTANORDatePickerColumn
             Return MyBase.CellTemplate
         End Get
         Set(ByVal value As DataGridViewCell)
-            ' This accepts Nothing, the cell type itself, or one of its base types. A subclass of
-            ' the cell fails the check.
-            If value IsNot Nothing AndAlso Not value.GetType().IsAssignableFrom(GetType(TELTANORDatePickerCell)) Then
+            ' This accepts Nothing, the cell type itself, or one of its subclasses. Any other
+            ' cell type fails the check.
+            If value IsNot Nothing AndAlso Not GetType(TELTANORDatePickerCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a TELTANORDatePickerCell")
             End If
 
