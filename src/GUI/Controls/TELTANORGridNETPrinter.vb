@@ -115,6 +115,8 @@ Public Class TELTANORGridNETPrinter
                 'Calculate height for each rows
                 If Not _TheDataGridView.Rows.Item(j).DefaultCellStyle.Font Is Nothing Then
                     TheFont = _TheDataGridView.Rows.Item(j).DefaultCellStyle.Font
+                Else
+                    TheFont = _TheDataGridView.DefaultCellStyle.Font
                 End If
                 If TheFont.Equals(DBNull.Value) Then
                     TheFont = _TheDataGridView.DefaultCellStyle.Font
@@ -218,8 +220,9 @@ Public Class TELTANORGridNETPrinter
             sf.Alignment = StringAlignment.Far
             f = New Font("Tahoma", 8, FontStyle.Regular, GraphicsUnit.Point)
             r = New RectangleF(_LeftMargin, _CurrentY, _PageWidth - _RightMargin - _LeftMargin, g.MeasureString(thePageNumber, f).Height)
-            g.DrawString(thePageNumber, f, New SolidBrush(Color.Black), r, sf)
+            g.DrawString(thePageNumber, f, Brushes.Black, r, sf)
             _CurrentY += g.MeasureString(thePageNumber, f).Height
+            f.Dispose()
         End If
 
         If _IsWithTitle Then
@@ -237,7 +240,9 @@ Public Class TELTANORGridNETPrinter
             End If
 
             r = New RectangleF(_LeftMargin, _CurrentY, _PageWidth - _RightMargin - _LeftMargin, g.MeasureString(_TheTitleText, _TheTitleFont).Height)
-            g.DrawString(_TheTitleText, _TheTitleFont, New SolidBrush(_TheTitleColor), r, sf)
+            Using titleBrush As New SolidBrush(_TheTitleColor)
+                g.DrawString(_TheTitleText, _TheTitleFont, titleBrush, r, sf)
+            End Using
             _CurrentY += g.MeasureString(_TheTitleText, _TheTitleFont).Height
         End If
         If _IsCenterOnPage Then
@@ -291,6 +296,9 @@ Public Class TELTANORGridNETPrinter
                 CurrentX += TheWidth
             End If
         Next
+        brush.Dispose()
+        Backbrush.Dispose()
+        pen.Dispose()
         _CurrentY += _RowHeaderHeight
     End Sub
     ''' <summary>
@@ -324,6 +332,8 @@ Public Class TELTANORGridNETPrinter
                     If TheFont.Equals(DBNull.Value) Then
                         TheFont = _TheDataGridView.DefaultCellStyle.Font
                     End If
+                Else
+                    TheFont = _TheDataGridView.DefaultCellStyle.Font
                 End If
 
                 'Get ForeColor and BackColor
@@ -381,6 +391,9 @@ Public Class TELTANORGridNETPrinter
                         CurrentX = CurrentX + TheWidth
                     End If
                 Next
+                brush.Dispose()
+                OddBackbrush.Dispose()
+                EvenBackbrush.Dispose()
                 _CurrentY += _RowsHeight(CurrentRow)
                 ' The check runs after the row is drawn, so the row that crosses the limit is
                 ' still printed on this page.
