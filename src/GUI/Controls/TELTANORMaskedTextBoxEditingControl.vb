@@ -124,7 +124,7 @@ Namespace GUI.Controls
       Select Case keyData And Keys.KeyCode
         Case Keys.Right
           If SelectionLength = 0 AndAlso _
-              SelectionStart = Me.ToString().Length Then
+              SelectionStart = Me.Text.Length Then
             Return Not dataGridViewWantsInputKey
           Else
             Return True
@@ -140,7 +140,7 @@ Namespace GUI.Controls
             Return True
           End If
         Case Keys.Home, Keys.End
-          If SelectionLength = Me.ToString().Length Then
+          If SelectionLength = Me.Text.Length Then
             Return Not dataGridViewWantsInputKey
           Else
             Return True
@@ -154,7 +154,7 @@ Namespace GUI.Controls
             Return Not dataGridViewWantsInputKey
           End If
         Case Keys.Delete
-          If (SelectionLength > 0) OrElse (SelectionStart < Me.ToString().Length) Then
+          If (SelectionLength > 0) OrElse (SelectionStart < Me.Text.Length) Then
             Return True
           Else
             Return Not dataGridViewWantsInputKey
