@@ -137,8 +137,10 @@ Namespace GUI.Controls
       ' The shared box serves as the formatter. Its Text is overwritten each time any money cell
       ' is formatted, and the result follows its current sign, comma, symbol and precision
       ' settings. Text must be set before FormattedValue is read.
-      grid.GlobalMoneyTextBox.Text = res
-      res = grid.GlobalMoneyTextBox.FormattedValue
+      If grid IsNot Nothing Then
+        grid.GlobalMoneyTextBox.Text = res
+        res = grid.GlobalMoneyTextBox.FormattedValue
+      End If
       Return res
     End Function
 
@@ -217,7 +219,7 @@ Namespace GUI.Controls
       End Get
       Set(ByVal value As DataGridViewCell)
         ' Ensure that the cell used for the template is a TELTANORMoneyTextBoxCell.
-        If Not (value Is Nothing) AndAlso Not value.GetType().IsAssignableFrom(GetType(TELTANORMoneyTextBoxCell)) Then
+        If Not (value Is Nothing) AndAlso Not GetType(TELTANORMoneyTextBoxCell).IsAssignableFrom(value.GetType()) Then
           Throw New InvalidCastException("Must be a TELTANORMoneyTextBoxCell")
         End If
         MyBase.CellTemplate = value
@@ -249,7 +251,7 @@ Namespace GUI.Controls
       End Get
       Set(ByVal value As DataGridViewCell)
         ' Ensure that the cell used for the template is a TELTANORMoneyTextBoxCell2.
-        If Not value Is Nothing AndAlso Not value.GetType().IsAssignableFrom(GetType(TELTANORMoneyTextBoxCell2)) Then
+        If Not value Is Nothing AndAlso Not GetType(TELTANORMoneyTextBoxCell2).IsAssignableFrom(value.GetType()) Then
           Throw New InvalidCastException("Cell type is not based upon the MaskedTextBoxCell.")
         End If
         MyBase.CellTemplate = value
