@@ -466,6 +466,8 @@ Public Class TELTANORMoneyTextBoxControl
     ''' control reads the clipboard.
     ''' </summary>
     Protected Overloads Overrides Sub WndProc(ByRef m As Message)
+        Dim baseCalled As Boolean = False
+        Dim oDataObject As DataObject = Nothing
         Try
             Dim oStringFormat As String = String.Empty
             If (m.Msg = WM_COPY) Then
@@ -476,6 +478,7 @@ Public Class TELTANORMoneyTextBoxControl
                 oStringFormat = stringFormat
                 ' update clipboard value
                 If Not (String.IsNullOrEmpty(stringFormat)) Then
+                    oDataObject = CopyClipboardData()
                     If (StripTabsAndNewlinesFromClipboardText) Then
                         Try
                             'Can't have newlines or tabs in a control
@@ -514,6 +517,7 @@ Public Class TELTANORMoneyTextBoxControl
                 RaiseEvent BeforeTextPaste(Me, New EventArgs())
             End If
 
+            baseCalled = True
             MyBase.WndProc(m)
 
             If (m.Msg = WM_COPY) Then
@@ -522,14 +526,36 @@ Public Class TELTANORMoneyTextBoxControl
                 Dim evtArg As EventArgs = New EventArgs()
                 'raise after paste to clipboard event 
                 RaiseEvent AfterTextPaste(Me, evtArg)
-                ' The original text is restored only after AfterTextPaste runs, so handlers of
-                ' that event still see the cleaned clipboard text.
-                Clipboard.SetData(DataFormats.StringFormat, oStringFormat)
+                ' The original clipboard content is restored only after AfterTextPaste runs, so
+                ' handlers of that event still see the cleaned clipboard text.
+                If oDataObject IsNot Nothing Then
+                    Clipboard.SetDataObject(oDataObject, True)
+                End If
             End If
         Catch ex As Exception
-            ' do nothing
+            ' let the base control handle the message
+            If Not baseCalled Then
+                MyBase.WndProc(m)
+            End If
         End Try
     End Sub
+
+    Friend Shared Function CopyClipboardData() As DataObject
+        Dim copy As New DataObject()
+        Dim source As IDataObject = Clipboard.GetDataObject()
+        If source IsNot Nothing Then
+            For Each format As String In source.GetFormats(False)
+                Try
+                    Dim data As Object = source.GetData(format, False)
+                    If data IsNot Nothing Then
+                        copy.SetData(format, False, data)
+                    End If
+                Catch ex As Exception
+                End Try
+            Next
+        End If
+        Return copy
+    End Function
 
     ''' <summary>
     ''' DATE, INTEGER, NUMERIC and CURRENCY are checked by parsing. Any other spec passes.
@@ -640,9 +666,10 @@ Public Class TELTANORMoneyTextBoxControl
             AllowedChars = "1234567890."
         End If
         Try
-            ' Backspace is the only character outside AllowedChars that is let through.
+            ' Control characters (but not the DEL of Ctrl+Backspace), such as backspace and the copy,
+            ' cut and paste keys, are the only characters outside AllowedChars that are let through.
             If InStr(AllowedChars, e.KeyChar) = 0 Then
-                If Not e.KeyChar = vbBack Then
+                If Not Char.IsControl(e.KeyChar) OrElse e.KeyChar = ChrW(127) Then
                     e.Handled = True
                 End If
             ElseIf e.KeyChar = "." Then
@@ -657,8 +684,8 @@ Public Class TELTANORMoneyTextBoxControl
                     e.Handled = True
                 End If
             ElseIf e.KeyChar = "-" Then
-                ' Only one minus sign is allowed. Its position in the text is not checked.
-                If InStr(Me.Text, "-") Then
+                ' Only one minus sign is allowed, and only at the start of the text.
+                If InStr(Me.Text, "-") OrElse Me.SelectionStart <> 0 Then
                     'Don't allow multiple negative signs
                     e.Handled = True
                 End If
@@ -772,8 +799,10 @@ Public Class TELTANORMoneyTextBoxControl
             If _DisplayCommas Then
                 ' With commas on and a precision of 2, the format is
                 ' "{0:###,###,###,###,###,##0.00}", so 1234.5 gives "1,234.50". With commas off,
-                ' only ".00" follows the colon.
+                ' "0.00" follows the colon.
                 fs.Append("###,###,###,###,###,##0")
+            Else
+                fs.Append("0")
             End If
             If _MoneyPrecision > 0 Then
                 fs.Append(".")
@@ -808,7 +837,11 @@ Public Class TELTANORMoneyTextBoxControl
             ' The implied scale is 10 to the power MoneyPrecision. For example "$1,234.56" becomes
             ' "123456", then "0000123456" with length 10. A result longer than UnformattedLength
             ' is not shortened.
-            ufv = ufv.PadLeft(_UnformattedLength, "0")
+            If ufv.StartsWith("-") Then
+                ufv = "-" & ufv.Substring(1).PadLeft(_UnformattedLength - 1, "0")
+            Else
+                ufv = ufv.PadLeft(_UnformattedLength, "0")
+            End If
         Catch ex As Exception
 
         End Try
@@ -819,16 +852,18 @@ Public Class TELTANORMoneyTextBoxControl
     Private Function AddInDecimalAndFormat(value As String) As String
         Dim t As String = ""
         Try
-            ' The value is padded and a dot is placed before the last two characters. This assumes
-            ' two implied decimals whatever MoneyPrecision is. For example "123456" becomes
+            ' The value is padded and a dot is placed before the last MoneyPrecision characters.
+            ' For example with a precision of 2, "123456" becomes
             ' "…001234.56", which formats as 1234.56. An empty input becomes all zeros and formats
-            ' as zero, not as "".
-            value = value.PadLeft(100, "0")
+            ' as zero, not as "". A leading minus sign stays in front of the padding.
+            Dim neg As Boolean = value.StartsWith("-")
+            value = value.TrimStart("-"c).PadLeft(100, "0")
             Dim i As Integer
             i = Len(value)
-            If i > 2 Then
-                value = value.Insert(i - 2, ".")
+            If _MoneyPrecision > 0 AndAlso i > _MoneyPrecision Then
+                value = value.Insert(i - _MoneyPrecision, ".")
             End If
+            If neg Then value = "-" & value
         Catch ex As Exception
 
         End Try
