@@ -1151,7 +1151,7 @@ Namespace GUI.Controls
                     Dim mNewpoint As New Point(mousepoint.X - mLeftxOffset, mousepoint.Y - mLeftyOffset)
                     Dim mNewWidth As Integer = storedOposite.X - mNewpoint.X
                     Dim mNewHeight As Integer = storedOposite.Y - mNewpoint.Y
-                    If mNewHeight > 25 Then
+                    If mNewWidth > 25 Then
                         ' Moves the left edge while Width shrinks or grows, so the right edge
                         ' stays at storedOposite.X.
                         Me.Left = mNewpoint.X
