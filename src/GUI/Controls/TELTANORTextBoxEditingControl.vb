@@ -52,7 +52,11 @@ Public Class TELTANORTextBoxEditingControl
 
 	Public Function EditingControlWantsInputKey(ByVal keyData As Keys, ByVal dataGridViewWantsInputKey As Boolean) As Boolean Implements IDataGridViewEditingControl.EditingControlWantsInputKey
 		' Returning True keeps keys the grid would use to move between cells, such as the arrows,
-		' in the text box.
+		' in the text box; Tab, Enter and Escape go to the grid.
+		Select Case keyData And Keys.KeyCode
+			Case Keys.Tab, Keys.Enter, Keys.Escape
+				Return False
+		End Select
 		Return True
 	End Function
 
