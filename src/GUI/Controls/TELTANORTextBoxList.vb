@@ -184,6 +184,7 @@ Public Class TELTANORTextBoxList
                             Dim tmp_font As Drawing.Font = tmpLabel.Font
                             Dim tmpStringWidth As Single = g.MeasureString(tmpLabel.Text, tmp_font, tmpLabel.Width).Width
                             Dim tmpStringHeight As Single = g.MeasureString(tmpLabel.Text, tmp_font, tmpLabel.Width).Height
+                            g.Dispose()
                             ' A description that wraps past the row height makes the row grow. If
                             ' the measured height is 40, the panel becomes the default item height
                             ' plus 30.
@@ -268,6 +269,7 @@ Public Class TELTANORTextBoxList
                 End If
             Else
                 lbList.SelectedIndex = -1
+                _SelectedIndex = -1
                 Dim arrLineItem() As String
                 Dim idx As Integer
                 ' The code column width is MaxLength capped at 10. With MaxLength 4, "AB~Alpha" is
@@ -281,7 +283,7 @@ Public Class TELTANORTextBoxList
                         strDesc = arrLineItem(1).Trim
                         strDisp = strCode + " - " + strDesc
 
-                        If Me.Text.Trim = strCode Then _SelectedIndex = idx
+                        If Me.Text.Trim = arrLineItem(0).Trim Then _SelectedIndex = idx
 
                         lbList.Items.Add(strDisp)
 
@@ -347,6 +349,12 @@ Public Class TELTANORTextBoxList
             ControlKey = "lbList_" & Me.Name
         End If
         If theForm.Controls.ContainsKey(ControlKey) Then theForm.Controls.RemoveByKey(ControlKey)
+        For i As Integer = pnlSubList.Controls.Count - 1 To 0 Step -1
+            pnlSubList.Controls(i).Dispose()
+        Next
+        For i As Integer = pnlHeader.Controls.Count - 1 To 0 Step -1
+            pnlHeader.Controls(i).Dispose()
+        Next
         pnlList.Controls.Clear()
         pnlSubList.Controls.Clear()
         pnlHeader.Controls.Clear()
@@ -416,11 +424,12 @@ Public Class TELTANORTextBoxList
             .SelectedIndex = -1
             _SelectedIndex = -1
 
+            If charCount > 10 Then charCount = 10
             code = code.PadRight(charCount, " "c)
             For ctr As Integer = 0 To .Items.Count - 1
                 itemstring = .Items(ctr).ToString()
-                If charCount >= itemstring.Length Then
-                    charCount = itemstring.Length
+                If charCount > itemstring.Length Then
+                    Continue For
                 End If
 
                 If itemstring.Substring(0, charCount) = code Then
@@ -438,6 +447,7 @@ Public Class TELTANORTextBoxList
     ''' Entries were padded to this same width, so the substring covers the code column.
     ''' </summary>
     Private Sub lbList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If CStr(lbList.Tag) = "SuppressEvent" Then Exit Sub
         Dim selectedCode As String = ""
         If lbList.SelectedIndex <> -1 Then
             selectedCode = lbList.Items(lbList.SelectedIndex).ToString
@@ -561,7 +571,7 @@ Public Class TELTANORTextBoxList
                     If _SelectedIndex <= 0 Then _SelectedIndex = 0
                 ElseIf e.KeyCode = Keys.Down Then
                     _SelectedIndex += 1
-                    If _SelectedIndex > _Items.Length - 1 Then _SelectedIndex = _Items.Length - 1
+                    If _SelectedIndex > ListCount - 1 Then _SelectedIndex = ListCount - 1
                 End If
 
                 HighLight(_SelectedIndex)
@@ -582,9 +592,9 @@ Public Class TELTANORTextBoxList
                     If _SelectedIndex <= 0 Then _SelectedIndex = 0
                 ElseIf e.KeyCode = Keys.Down Then
                     _SelectedIndex += 1
-                    If _SelectedIndex > _Items.Length - 1 Then _SelectedIndex = _Items.Length - 1
+                    If _SelectedIndex > ListCount - 1 Then _SelectedIndex = ListCount - 1
                 End If
-                lbList.SelectedIndex = _SelectedIndex
+                If _SelectedIndex < lbList.Items.Count Then lbList.SelectedIndex = _SelectedIndex
             Else
                 If Me.Text.Trim.Length > 0 Then
                     SelectListBoxByValue(Me.Text, Me.MaxLength)
@@ -673,6 +683,7 @@ Public Class TELTANORTextBoxList
 
     Public ReadOnly Property ListCount() As Integer
         Get
+            If _Items Is Nothing Then Return 0
             Return _Items.Length
         End Get
     End Property
@@ -871,6 +882,7 @@ Public Class TELTANORTextBoxList
 
         RefreshList()
 
+        Return index
     End Function
 
     Public Sub ClearList()
@@ -893,7 +905,7 @@ Public Class TELTANORTextBoxList
     ''' An index of -1 or past the end is ignored. The selection is clamped to the new last index.
     ''' </summary>
     Public Sub RemoveAt(ByVal index As Integer)
-        If index = -1 OrElse index > _Items.Length - 1 Then Exit Sub
+        If index = -1 OrElse index > ListCount - 1 Then Exit Sub
         Dim arrCodeList(_Items.Length - 2) As String
         Dim i As Integer = 0
 
