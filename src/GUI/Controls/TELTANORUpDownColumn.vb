@@ -19,7 +19,7 @@ Public Class TELTANORUpDownColumn
         Set(ByVal Value As System.Windows.Forms.DataGridViewCell)
             ' Ensure that the cell used for the template is a TELTANORUpDownCell. 
             If Not Value Is Nothing AndAlso _
-                Not Value.GetType().IsAssignableFrom(GetType(TELTANORUpDownCell)) Then
+                Not GetType(TELTANORUpDownCell).IsAssignableFrom(Value.GetType()) Then
                 Throw New System.InvalidCastException("Must be a TELTANORUpDownCell")
             End If
             MyBase.CellTemplate = Value
