@@ -170,7 +170,9 @@ Friend Class MessageBoxCustom
         End If
         Label1.Width = Me.Width - Label1.Left - 1
 
-        textSize = (Label1.CreateGraphics).MeasureString(Label1.Text, Label1.Font).ToSize
+        Using g As Graphics = Label1.CreateGraphics
+            textSize = g.MeasureString(Label1.Text, Label1.Font).ToSize
+        End Using
         textHeight = textSize.Height
         totalWidth = textSize.Width + Label1.Padding.Horizontal
         If totalWidth > Label1.Width Then
