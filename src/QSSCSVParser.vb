@@ -143,11 +143,6 @@ ErrorTrap:
         End If
 
         _Record = _ts.ReadLine()
-        ' Runs of three quotes are escaped quotes at a field edge; they are hidden first so the
-        ' quote pairing below does not match them.
-        _Record = Replace(_Record, FieldSeperator & """""""", FieldSeperator & "_dataquote_")
-        _Record = Replace(_Record, """""""" & FieldSeperator, "_dataquote_" & FieldSeperator)
-        _Record = Replace(_Record, """""""", "_dataquote_")
 
         ' If there are quotes in the string, eat strings with
         ' embedded commas.  This allows string fields with the
@@ -155,11 +150,16 @@ ErrorTrap:
 
         DataQuotes = False
 
-        ' Each pass takes the first two quotes, hides delimiters between them and drops the
-        ' quotes. An odd, unmatched quote ends the loop and stays in the field.
+        ' Each pass takes the first quote and its closing quote, hides delimiters between them and
+        ' drops the quotes; a doubled quote inside stays as one quote. An odd, unmatched quote ends
+        ' the loop and stays in the field.
         While (InStr(1, _Record, """", CompareMethod.Binary) <> 0) And (DataQuotes = False)
             FirstQuote = InStr(1, _Record, """", CompareMethod.Binary)
             SecondQuote = InStr((FirstQuote + 1), _Record, """", CompareMethod.Binary)
+            While (SecondQuote > 0) AndAlso (Mid(_Record, SecondQuote + 1, 1) = """")
+                _Record = Left(_Record, SecondQuote - 1) & "_dataquote_" & Mid(_Record, SecondQuote + 2)
+                SecondQuote = InStr((SecondQuote + Len("_dataquote_")), _Record, """", CompareMethod.Binary)
+            End While
             If (FirstQuote = 0) Or (SecondQuote = 0) Then
                 DataQuotes = True
             Else
@@ -198,6 +198,7 @@ ErrorTrap:
                 _fso = Nothing
             End If
             If Not _ts Is Nothing Then
+                _ts.Close()
                 _ts = Nothing
             End If
         End If
