@@ -168,8 +168,7 @@ Public Class QSSPDFReader
     ''' <param name="nameddest">An optional Named Destination.</param>
     Private Sub LaunchNewPDFViewer(filename As String, foldername As String, Optional nameddest As String = "")
 
-        ' Any failure to start the viewer is caught and ignored, and the caller is not told that
-        ' the report did not open.
+        ' Any failure to start the viewer is reported to the user.
         Try
             Dim strExe As String
             Dim myProcess As Process
@@ -181,9 +180,10 @@ Public Class QSSPDFReader
             ' cmd=PDFVIEW;filefrompath=C:\Reports;filefrom=a.pdf;filefromtype= and the named
             ' destination travels under filefromtype.
             myProcess = System.Diagnostics.Process.Start(strExe, "cmd=" + "PDFVIEW" + ";filefrompath=" + foldername + ";filefrom=" + filename + ";filefromtype=" + nameddest)
+            If myProcess IsNot Nothing Then myProcess.Dispose()
 
         Catch ex As Exception
-
+            MsgBox("Unable to start the PDF viewer." & vbCrLf & vbCrLf & ex.Message, vbOKOnly Or vbExclamation, "Open PDF File")
         End Try
 
 
@@ -240,7 +240,7 @@ Public Class QSSPDFReader
             End If
 
         Catch ex As Exception
-
+            MsgBox("Unable to open the PDF." & vbCrLf & vbCrLf & ex.Message, vbOKOnly Or vbExclamation, "Open PDF File")
         End Try
 
     End Sub
