@@ -157,7 +157,7 @@ Public Class AccountClassValidatorPerpay
                             .ErrorText = V.Substring(50, 50)
                             'Error Message
 
-                            If .ErrorCode = 0 Then
+                            If .ErrorCode <> 0 Then
                                 .ErrorMessage = .UnformattedAccount.Trim & " - " & .ErrorText & " (Err Code: " & .ErrorCode.ToString().PadLeft(4, "0"c).Trim & ")"
                             End If
                         End With
@@ -238,6 +238,7 @@ Public Class AccountClassValidatorPerpay
         Catch ex As Exception
 
         Finally
+            RemDatabaseEventHandles()
             RegisterSocketCallBack(OrigSocketCallback)
             CurrSocket.MyCallBack = OrigSocketCallback
         End Try
@@ -432,12 +433,12 @@ Public Class SaveCustomSettings
                 Me.Height = 300
             End Try
             Try
-                Me.X = CInt(Mid(Settings, 13, 6))
+                Me.X = CInt(Mid(Settings, 13, 6).TrimStart("0"c))
             Catch ex As System.Exception
                 Me.X = 0
             End Try
             Try
-                Me.Y = CInt(Mid(Settings, 19, 6))
+                Me.Y = CInt(Mid(Settings, 19, 6).TrimStart("0"c))
             Catch ex As System.Exception
                 Me.Y = 0
             End Try
