@@ -31,6 +31,8 @@ Public Class TELTANORSearchBoxWF
     Private _IngoreChange As Boolean = False
     Private _Timer As Timer
     Private _DefaultText As String = "Search tree for masterfiles"
+    Private ReadOnly _PlaceholderFont As New Font("Microsoft Sans Serif", 12, FontStyle.Italic)
+    Private ReadOnly _EntryFont As New Font("Microsoft Sans Serif", 12, FontStyle.Regular)
 
 
 #End Region
@@ -62,10 +64,10 @@ Public Class TELTANORSearchBoxWF
             Return _DefaultText
         End Get
         Set(ByVal value As String)
-            ' Only the stored text changes. A placeholder already on screen keeps the old text
-            ' until ResetSearchText runs, and it then no longer matches DefaultText, so it is
-            ' treated as typed text.
+            ' A placeholder already on screen is replaced with the new text.
+            Dim showingPlaceholder As Boolean = (Trim(Me.txtSearch.Text) = _DefaultText)
             _DefaultText = value
+            If showingPlaceholder Then ResetSearchText()
         End Set
     End Property
 
@@ -93,7 +95,7 @@ Public Class TELTANORSearchBoxWF
 
         Try
             With Me.txtSearch
-                .Font = New Font("Microsoft Sans Serif", 12, FontStyle.Italic)
+                .Font = _PlaceholderFont
                 .ForeColor = System.Drawing.Color.Gray
                 .Text = DefaultText
             End With
@@ -107,7 +109,7 @@ Public Class TELTANORSearchBoxWF
 
         Try
             With Me.txtSearch
-                .Font = New Font("Microsoft Sans Serif", 12, FontStyle.Regular)
+                .Font = _EntryFont
                 .ForeColor = System.Drawing.Color.Black
                 _IngoreChange = True
                 .Clear()
@@ -153,7 +155,11 @@ Public Class TELTANORSearchBoxWF
             ' Stopping first makes each pause in typing report once. The timer stays off until the
             ' text changes again.
             If Not (_Timer Is Nothing) Then _Timer.Stop()
-            RaiseEvent SearchInvolked(Me.txtSearch.Text)
+            If Trim(Me.txtSearch.Text) = DefaultText Then
+                RaiseEvent SearchInvolked(String.Empty)
+            Else
+                RaiseEvent SearchInvolked(Me.txtSearch.Text)
+            End If
         Catch ex As Exception
 
         End Try
@@ -168,7 +174,7 @@ Public Class TELTANORSearchBoxWF
             Me.ResetSearchText()
             _Timer = New Timer
             ' The timer starts already running, so 500 ms after load SearchInvolked fires once
-            ' with the placeholder text as Search_Text.
+            ' with an empty query (the placeholder).
             _Timer.Interval = 500
             AddHandler _Timer.Tick, AddressOf Me.OnTimedEvent
             _Timer.Enabled = True
@@ -177,6 +183,15 @@ Public Class TELTANORSearchBoxWF
 
         End Try
 
+    End Sub
+
+    Private Sub TELTANORSearchBoxWF_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Not (_Timer Is Nothing) Then
+            _Timer.Stop()
+            _Timer.Dispose()
+        End If
+        _PlaceholderFont.Dispose()
+        _EntryFont.Dispose()
     End Sub
 
     Private Sub pnlSearch_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -246,7 +261,7 @@ Public Class TELTANORSearchBoxWF
                 _Timer.Start()
             End If
             ' Restoring the placeholder sets Text, which runs this handler again and restarts the
-            ' timer, so clearing the box reports DefaultText after 500 ms.
+            ' timer; the tick reports the placeholder as an empty query.
             If String.IsNullOrWhiteSpace(Me.txtSearch.Text) Then
                 ResetSearchText()
             End If
