@@ -35,6 +35,9 @@ Public Class TELTANORVerticalLabel
 
         e.Graphics.RotateTransform(270)
         e.Graphics.DrawString(Me.Text, Me.Font, bb2, 0, 0)
+        ff.Dispose()
+        bb.Dispose()
+        bb2.Dispose()
     End Sub
 
     Private Sub VTextBox_Resize(ByVal sender As Object, ByVal e As EventArgs) _
