@@ -464,10 +464,10 @@ Public Class clsDocumentProcessing
 
 					'Adding  descs is special
 					If MatchLineType(TMPDocument.Line_Type, DocLineType.desc) Then
-						_docs(i).AddDesc(theLN.Substring(39, 200).Trim, CInt(Val(theLN.Substring(36, 2))))
+						_docs(i).AddDesc(theLN.Substring(39, 210).Trim, CInt(Val(theLN.Substring(36, 2))))
 					End If
 					If MatchLineType(TMPDocument.Line_Type, DocLineType.keyw) Then
-						_docs(i).AddKeywords(theLN.Substring(39, 200).Trim, CInt(Val(theLN.Substring(36, 2))))
+						_docs(i).AddKeywords(theLN.Substring(39, 210).Trim, CInt(Val(theLN.Substring(36, 2))))
 					End If
 					Exit Sub
 				End If
@@ -511,6 +511,7 @@ Public Class clsDocumentProcessing
 	''' </summary>
 	Sub CheckProgVidoUserDocLinks()
 		Dim found As Boolean = False
+		If _docs(0) Is Nothing Then Exit Sub
 		For i = 0 To _docs.GetUpperBound(0)
 			Select Case Docs(i).Line_Type
 				Case "p2vl"
