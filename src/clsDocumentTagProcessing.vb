@@ -69,7 +69,7 @@ Public Class clsDocumentTagProcessing
 
         Try
             Dim idx As Integer = tag.IndexOf("newlink.")
-            idx = tag.IndexOf(".", idx + 8)
+            If idx >= 0 Then idx = tag.IndexOf(".", idx + 8)
             If idx > 0 And idx + 1 <= tag.Length Then
                 ' Tag is everything after the dot that ends the type, so
                 ' "x.newlink.video.part.one" gives "part.one". Any error leaves an empty tag,
