@@ -39,8 +39,8 @@ Partial Friend Class frmAbout
         If optPackageDescription.Checked Then
             lblTELTANORDescription.Text = "Package Description"
             txtFileVersion.Text = _
-                        "Build Version: " & GetFieldFromPackage(TELTANORPathDataRoot & "\updates\package.txt", "$version") & vbCrLf & vbCrLf & _
-                         "Version: " & GetFieldFromPackage(strFile & "\package.txt", "$Build Date and Time") & vbCrLf & vbCrLf & _
+                        "Version: " & GetFieldFromPackage(TELTANORPathDataRoot & "\updates\package.txt", "$version") & vbCrLf & vbCrLf & _
+                         "Build Version: " & GetFieldFromPackage(strFile & "\package.txt", "$Build Date and Time") & vbCrLf & vbCrLf & _
                          GetFieldFromPackage(strFile & "\package.txt", "$Package")
         ElseIf optSiteDescription.Checked Then
             lblTELTANORDescription.Text = "Site Description of Package"
@@ -390,7 +390,7 @@ Err_Handler:
         '------------------------------------------------------------
         ' Open RegKey Under KeyRoot {HKEY_LOCAL_MACHINE...}
         '------------------------------------------------------------
-        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, KEY_ALL_ACCESS, hKey) ' Open Registry Key
+        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, KEY_QUERY_VALUE, hKey) ' Open Registry Key
         If (rc <> ERROR_SUCCESS) Then GoTo GetKeyError               ' Handle Error...
 
         ' KeyValSize goes in as the buffer size and comes back as the number of bytes written.
@@ -405,7 +405,7 @@ Err_Handler:
 
         If (rc <> ERROR_SUCCESS) Then GoTo GetKeyError          ' Handle Registry Key Error...
 
-        If (Asc(Mid(tmpVal, KeyValSize, 1)) = 0) Then           ' Win95 Adds Null Terminated String...
+        If (KeyValType <> REG_DWORD) And (Asc(Mid(tmpVal, KeyValSize, 1)) = 0) Then ' Win95 Adds Null Terminated String...
             tmpVal = Mid(tmpVal, 1, KeyValSize - 1)             ' Null Found, Extract From String
         Else                                                    ' WinNT Does NOT Null Terminate String...
             tmpVal = Mid(tmpVal, 1, KeyValSize)                 ' Null Not Found, Extract String Only
@@ -420,7 +420,7 @@ Err_Handler:
                 ' DWORD bytes are read from last to first, so the little-endian value is built
                 ' most significant byte first.
                 For i = Len(tmpVal) To 1 Step -1                    ' Convert Each Bit
-                    KeyVal = KeyVal + Hex(Asc(Mid(tmpVal, i, 1)))   ' Build Value Char. By Char.
+                    KeyVal = KeyVal + Strings.Right("0" & Hex(Asc(Mid(tmpVal, i, 1))), 2) ' Build Value Char. By Char.
                 Next
                 KeyVal = Format$("&h" + KeyVal)                     ' Convert Double Word To String
         End Select
@@ -535,6 +535,7 @@ GetKeyError:        ' Cleanup After An Error Has Occured...
             AddHandler TheMenu.Click, AddressOf HelpRequestMenuHandler
             cm.MenuItems.Add(TheMenu)
             ' A new menu is built on every right-click and replaces the previous one.
+            If dgvUserSec.ContextMenu IsNot Nothing Then dgvUserSec.ContextMenu.Dispose()
             dgvUserSec.ContextMenu = cm
             dgvUserSec.ContextMenu.Show(dgvUserSec, New Point(e.X, e.Y))
 
