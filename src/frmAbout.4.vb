@@ -18,7 +18,7 @@ Partial Friend Class frmAbout
 	Private Sub HelpRequestMenuHandler(ByVal Sender As Object, ByVal e As System.EventArgs)
 		' Sender must be a MenuItem; any other sender type throws here.
 		Select Case CType(Sender, MenuItem).Text
-			Case "Open MTUS Manual to Usersec: " & CStr(dgvUserSec.GetCellValue(0, dgvUserSec.CurrentRow.Index)) & " [Ctrl+F1]"
+			Case "Open MTUS Manual to Usersec: " & If(dgvUserSec.CurrentRow Is Nothing, "", CStr(dgvUserSec.GetCellValue(0, dgvUserSec.CurrentRow.Index))) & " [Ctrl+F1]"
 				Try
 					Dim strKey As String = ""
 					' The manual opens at the row's entry only if the lookup leaves a non-blank
