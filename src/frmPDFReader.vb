@@ -27,8 +27,9 @@ Friend Class frmPDFReader
         Try
             ' Reading Handle forces the ActiveX control to be created. If the reader's control is
             ' not registered, this throws, so the flag stays False.
-            Dim AcroPDFPageTest As New AxAcroPDFLib.AxAcroPDF
-            Dim strObject As String = AcroPDFPageTest.Handle.ToString
+            Using AcroPDFPageTest As New AxAcroPDFLib.AxAcroPDF
+                Dim strObject As String = AcroPDFPageTest.Handle.ToString
+            End Using
             _Adobe_Found = True
         Catch ex As Exception
             _Adobe_Found = False
@@ -37,15 +38,15 @@ Friend Class frmPDFReader
     Private Sub frmPDFReader_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         If Me.WindowState = FormWindowState.Normal Then
             ' Enforces a minimum size of 600 x 500 in the Normal state and keeps the top-left
-            ' corner inside the primary screen's bounds.
+            ' corner inside the bounds of all screens.
             If Me.Height < 500 Then Me.Height = 500
             If Me.Width < 600 Then Me.Width = 600
-            ' The position is checked against the primary screen only. A window whose Top or Left
-            ' lies past those bounds is moved back to 1.
-            If Me.Top < 1 Or Me.Top > System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height Then
+            ' The position is checked against the virtual screen of all monitors. A window whose
+            ' Top or Left lies past those bounds is moved back to 1.
+            If Me.Top < System.Windows.Forms.SystemInformation.VirtualScreen.Top Or Me.Top > System.Windows.Forms.SystemInformation.VirtualScreen.Bottom Then
                 Me.Top = 1
             End If
-            If Me.Left < 1 Or Me.Left > System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width Then
+            If Me.Left < System.Windows.Forms.SystemInformation.VirtualScreen.Left Or Me.Left > System.Windows.Forms.SystemInformation.VirtualScreen.Right Then
                 Me.Left = 1
             End If
         End If
@@ -159,7 +160,7 @@ Friend Class frmPDFReader
     End Sub
     ''' <summary>
     ''' Passes the file to the external viewer as semicolon-separated key=value pairs. Any failure
-    ''' to start it is ignored. ShowPDFFile calls this without nameddest, so filefromtype is sent
+    ''' to start it is reported to the user. ShowPDFFile calls this without nameddest, so filefromtype is sent
     ''' empty.
     ''' </summary>
     Private Sub LaunchNewPDFViewer(ByVal filename As String _
@@ -169,7 +170,7 @@ Friend Class frmPDFReader
         Try
             System.Diagnostics.Process.Start(TELTANORPathEXE & "\TELTANORControlCenter\qssnetpdfviewer.exe", "cmd=PDFVIEW;filefrompath=" & foldername & ";filefrom=" & filename & ";filefromtype=" & nameddest)
         Catch ex As Exception
-
+            MsgBox("Unable to start the PDF viewer." & vbCrLf & vbCrLf & ex.Message, vbOKOnly Or vbExclamation, "Open PDF File")
         End Try
     End Sub
     Friend Sub ShowPDFFile(ByVal filename As String _
