@@ -346,7 +346,7 @@ Friend Class frmPrintOptions
                     'Open the file with the Excel Wizard
                     TELTANORGridNET.ExportToExcelWiz(ExcelFilePath)
                 Catch e As Exception
-
+                    MsgBox("The file could not be opened in Excel: " & e.Message, MsgBoxStyle.Critical)
                 End Try
             End If
 
@@ -382,6 +382,7 @@ Friend Class frmPrintOptions
                         End With
                     End If
                 Catch ex As Exception
+                    MsgBox("The text file could not be created or opened: " & ex.Message, MsgBoxStyle.Critical)
                 End Try
             End If
 
@@ -401,7 +402,8 @@ Friend Class frmPrintOptions
                     TELTANORGridNET.ExportToFile(FileName, _CallerForm.grdPrint, True, DelimiterString)
 
                 Catch ex As Exception
-
+                    MsgBox("The file for the PDF could not be created: " & ex.Message, MsgBoxStyle.Critical)
+                    Return
                 End Try
 
                 'Check if the Text2PDF Form is loaded - it will be set to Nothing
