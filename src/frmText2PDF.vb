@@ -180,6 +180,7 @@ Friend Class frmText2PDF
     z(3).theWidth = 14
     z(3).theHeight = 11
     With cmbPaperSize
+      .Clear()
       .AddItem("11 x 8.5 - Landscape", z(0))
       .AddItem("8.5 x 11 - Portrait", z(1))
       .AddItem("8.5 x 14 - Portrait", z(2))
