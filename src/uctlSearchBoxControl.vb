@@ -171,7 +171,11 @@ Public Class uctlSearchBoxControl
                 ' Stopped on each tick so one pause raises exactly one search.
                 _Timer.Stop()
             End If
-            RaiseEvent SearchInvolked(txtSearch.Text)
+            If txtSearch.Text = _DefaultText Then
+                RaiseEvent SearchInvolked(String.Empty)
+            Else
+                RaiseEvent SearchInvolked(txtSearch.Text)
+            End If
         Catch ex As Exception
         End Try
 
