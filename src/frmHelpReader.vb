@@ -85,11 +85,11 @@ Public Class frmHelpReader
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' A window above the top edge or below the primary screen is pulled back to 1.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then
+                    ' A window above or below all screens is pulled back to 1.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then
                         Me.Top = 1
                     End If
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then
                         Me.Left = 1
                     End If
                 End If

@@ -71,12 +71,11 @@ Public Class frmVideo
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' This keeps the top-left corner at 1 or more and within the primary screen
-                    ' bounds.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then
+                    ' This keeps the top-left corner within the bounds of all screens.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then
                         Me.Top = 1
                     End If
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then
                         Me.Left = 1
                     End If
                 End If

@@ -147,9 +147,9 @@ Public Class frmVideomPlayer
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' A position off the primary screen is moved back to 1.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then Me.Top = 1
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then Me.Left = 1
+                    ' A position off all screens is moved back to 1.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then Me.Top = 1
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then Me.Left = 1
                 End If
                 LorroZo.TELTANORNetBase.CoreRoutines.ValidateFormSizing(Me, 1058, 763, 0, 0, -1, -1, -1, -1)
             End If
