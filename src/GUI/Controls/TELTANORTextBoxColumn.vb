@@ -16,7 +16,7 @@ Public Class TELTANORTextBoxColumn
 		Set(ByVal value As DataGridViewCell)
 			' Ensure that the cell used for the template is a TELTANORTextBoxCell.
 			If value IsNot Nothing AndAlso _
-				Not value.[GetType]().IsAssignableFrom(GetType(TELTANORTextBoxCell)) Then
+				Not GetType(TELTANORTextBoxCell).IsAssignableFrom(value.[GetType]()) Then
 				Throw New InvalidCastException("Must be a TELTANORTextBoxCell")
 			End If
 			MyBase.CellTemplate = value
