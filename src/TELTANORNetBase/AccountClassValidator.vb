@@ -871,6 +871,7 @@ Public Class AccountClassValidator
     Private Shared Sub ProcessGetAccountClassValidationInfo(ByVal sender As Object, ByRef MH As TELTANORSocketProxy.MessageHeaderNET, ByVal strInfo As String, ByVal ServerReqStatus As TELTANORSocketProxy.ServerRequestStatus)
         ' Detached first, so a later reply on the shared callback does not run this handler again.
         RemoveHandler CurrSocketCallback.NotifyReceiveComplete, AddressOf ProcessGetAccountClassValidationInfo
+        RemoveHandler CurrSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
 
         Try
 
@@ -1100,6 +1101,7 @@ Public Class AccountClassValidator
                                                                    ByVal ServerReqStatus As TELTANORSocketProxy.ServerRequestStatus)
 
         RemoveHandler _currSocketCallback.NotifyReceiveComplete, AddressOf ProcessGetAdditionalAcctClassValidationInfo
+        RemoveHandler _currSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
 
         Try
             Select Case MH.strStatus
