@@ -183,16 +183,18 @@ Public Class TELTANORTextBox
             MyBase.WndProc(m)
             Exit Sub
         End If
-        Dim oStringFormat As String = Nothing
+        Dim oDataObject As DataObject = Nothing
         Try
-            oStringFormat = Clipboard.GetData(DataFormats.StringFormat)
-            Dim stringFormat As String = StripClipboardText(oStringFormat)
-            If Not String.IsNullOrEmpty(stringFormat) Then Clipboard.SetData(DataFormats.StringFormat, stringFormat)
+            Dim stringFormat As String = StripClipboardText(Clipboard.GetData(DataFormats.StringFormat))
+            If Not String.IsNullOrEmpty(stringFormat) Then
+                oDataObject = TELTANORMoneyTextBoxControl.CopyClipboardData()
+                Clipboard.SetData(DataFormats.StringFormat, stringFormat)
+            End If
         Catch ex As Exception
         End Try
         MyBase.WndProc(m)
         Try
-            If Not String.IsNullOrEmpty(oStringFormat) Then Clipboard.SetData(DataFormats.StringFormat, oStringFormat)
+            If oDataObject IsNot Nothing Then Clipboard.SetDataObject(oDataObject, True)
         Catch ex As Exception
         End Try
     End Sub
