@@ -395,7 +395,11 @@ Public Class TELTANORAccountClassEditingControl
     ''' </summary>
     Public Function EditingControlWantsInputKey(ByVal keyData As System.Windows.Forms.Keys, ByVal dataGridViewWantsInputKey As Boolean) As Boolean Implements System.Windows.Forms.IDataGridViewEditingControl.EditingControlWantsInputKey
 
-        ' Let the TELTANORAccountClassEditingControl handle all keyData
+        ' Let the TELTANORAccountClassEditingControl handle all keyData but Tab, Enter and Escape
+        Select Case keyData And Keys.KeyCode
+            Case Keys.Tab, Keys.Enter, Keys.Escape
+                Return False
+        End Select
         Return True
 
     End Function

@@ -55,8 +55,12 @@ Public Class TELTANORUpDownEditingControl
     End Property
 
     Public Function EditingControlWantsInputKey(ByVal keyData As Keys, ByVal dataGridViewWantsInputKey As Boolean) As Boolean Implements IDataGridViewEditingControl.EditingControlWantsInputKey
-        ' Returning True for every key keeps arrows and other keys in the control instead of
-        ' letting the grid navigate while editing.
+        ' Returning True keeps arrows and other keys in the control instead of letting the grid
+        ' navigate while editing; Tab, Enter and Escape still go to the grid.
+        Select Case keyData And Keys.KeyCode
+            Case Keys.Tab, Keys.Enter, Keys.Escape
+                Return False
+        End Select
         Return True
     End Function
 
