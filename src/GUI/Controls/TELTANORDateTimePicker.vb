@@ -325,7 +325,7 @@ Partial Public Class TELTANORDateTimePicker
         End Get
         Set(ByVal Value As TELTANOREnumerations.TELTANORCaptionlabelPosition)
             _AssociateLabelPosition = Value
-            If Not _AssociateLabel Is Nothing Then
+            If _HasAssociateLabel AndAlso Not _AssociateLabel Is Nothing Then
                 Try
                     ShowAssociateLabel(Value)
                 Catch ex As Exception
@@ -475,11 +475,11 @@ Partial Public Class TELTANORDateTimePicker
     End Sub
     Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
         MyBase.OnHandleDestroyed(e)
-        If Not _AssociateLabel Is Nothing Then
+        If Not _AssociateLabel Is Nothing AndAlso Disposing Then
             _AssociateLabelAdded = False
             _AssociateLabel.Dispose()
         End If
-        If Not _MaskedTB Is Nothing Then
+        If Not _MaskedTB Is Nothing AndAlso Disposing Then
             _MaskedTBAdded = False
             _MaskedTB.Dispose()
         End If

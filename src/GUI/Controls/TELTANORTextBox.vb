@@ -354,7 +354,7 @@ Public Class TELTANORTextBox
 
     Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
         MyBase.OnHandleDestroyed(e)
-        If _AssociateLabel IsNot Nothing AndAlso RecreatingHandle = False Then
+        If _AssociateLabel IsNot Nothing AndAlso Disposing Then
             _AssociateLabelAdded = False
             _AssociateLabel.Dispose()
         End If
