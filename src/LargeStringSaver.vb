@@ -123,7 +123,7 @@ Public Class LargeStringSaver
 
     Public Function RetrieveLargeStringSetting(ByVal theKey As String,
                                                ByVal theDefaultValue As String) As String
-        Dim sbder As New System.Text.StringBuilder
+        Dim sb As New System.Text.StringBuilder
         Try
             _userDefinedKey = theKey
             _defaultReturnValue = theDefaultValue
@@ -139,13 +139,13 @@ Public Class LargeStringSaver
             _returnString = Nothing
             Dim noOfSubStrings As String = QSSXDSProxy.SettingValue(GENERALSECTION, _userDefinedKey, "0")
 
-            Dim lenOfSubStrings As Integer = 0
+            Dim subStringCount As Integer = 0
 
 
-            sbder = New System.Text.StringBuilder
+            sb = New System.Text.StringBuilder
 
             Try
-                lenOfSubStrings = CInt(noOfSubStrings)
+                subStringCount = CInt(noOfSubStrings)
             Catch ex As Exception
                 _returnString = Nothing
             End Try
@@ -153,14 +153,14 @@ Public Class LargeStringSaver
             Dim entry As String = Nothing
             Dim strrKey As String = Nothing
 
-            For i As Integer = 1 To lenOfSubStrings
+            For i As Integer = 1 To subStringCount
 
                 strrKey = _userDefinedKey & "." & i.ToString()
                 entry = UnCapEntry(QSSXDSProxy.SettingValue(GENERALSECTION, strrKey, Nothing))
-                sbder.Append(entry)
+                sb.Append(entry)
             Next
 
-            _returnString = sbder.ToString()
+            _returnString = sb.ToString()
         Catch ex As Exception
             'string is not present so pass
         End Try

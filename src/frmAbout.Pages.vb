@@ -15,7 +15,7 @@ Imports Microsoft
 Partial Friend Class frmAbout
     Inherits System.Windows.Forms.Form
 
-    Private bc As Boolean
+    Private _loadingUsersecs As Boolean
 
     Private Sub ShowVersionInfo()
         Dim strFile As String
@@ -173,14 +173,14 @@ Partial Friend Class frmAbout
     Private Sub SetupUsersecs(Optional ByVal getFreshCopy As Boolean = False)
         Dim k As String, usec As USERSEC256
 
-        ' bc blocks a second load while one is running, and the button stays disabled until the
+        ' _loadingUsersecs blocks a second load while one is running, and the button stays disabled until the
         ' end.
-        If bc Then Exit Sub
+        If _loadingUsersecs Then Exit Sub
 
         btnUserSec.Enabled = False
-        bc = True
+        _loadingUsersecs = True
 
-        ' Any error goes on to the next statement, so bc is always cleared and the button
+        ' Any error goes on to the next statement, so _loadingUsersecs is always cleared and the button
         ' re-enabled at the end, even if the request or a row fails.
         On Error Resume Next
         dicUSERSEC = QSSXDSProxy.USERSECRequestAll(New USERSEC256(Nothing), TELTANORClass.ServerDataType, getFreshCopy)
@@ -215,7 +215,7 @@ Partial Friend Class frmAbout
             .Sort(.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
         End With
 
-        bc = False
+        _loadingUsersecs = False
         btnUserSec.Enabled = True
     End Sub
 

@@ -1,6 +1,6 @@
 Public Class frmAdditionalSocketsInfo
 
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmAdditionalSocketsInfo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             ' KeyPreview is on, so this runs even while the grid has focus.
             If e.KeyCode = System.Windows.Forms.Keys.Escape OrElse e.KeyCode = Windows.Forms.Keys.Return OrElse e.KeyCode = Keys.Return Then

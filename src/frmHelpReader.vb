@@ -34,7 +34,7 @@ Public Class frmHelpReader
     ''' The close is cancelled and the form hidden, so the instance and its tabs are reused on the
     ''' next ShowPDFFile. Settings are saved on every close attempt.
     ''' </summary>
-    Private Sub frmHelpReaderData_FormClosing(ByVal sevdpr As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmHelpReaderData_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
         e.Cancel = True
         Me.Hide()
@@ -50,7 +50,7 @@ Public Class frmHelpReader
         End If
     End Sub
 
-    Private Sub frmHelpReaderData_Load(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmHelpReaderData_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ApplySettings()
         SetupMenuIcons()
         _mnuReturnToReaderWindow.Visible = True
@@ -100,12 +100,12 @@ Public Class frmHelpReader
         End If
     End Sub
 
-    Private Sub frmHelpReaderData_Shown(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub frmHelpReaderData_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Activate()
     End Sub
 
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As EventArgs) Handles tsmClose.Click
-        DoClose(sevdpr)
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmClose.Click
+        DoClose(sender)
     End Sub
 
     ''' <summary>
@@ -297,8 +297,8 @@ Public Class frmHelpReader
         Application.DoEvents()
     End Sub
 
-    Private Sub DoClose(ByVal sevdpr As Object)
-        CloseForm(sevdpr)
+    Private Sub DoClose(ByVal sender As Object)
+        CloseForm(sender)
     End Sub
 
     ''' <summary>

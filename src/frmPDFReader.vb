@@ -22,7 +22,7 @@ Friend Class frmPDFReader
     Public Sub New()
         InitializeComponent()
     End Sub
-    Private Sub frmPDFReaderData_Load(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmPDFReaderData_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         SetupMenuIcons()
         Try
             ' Reading Handle forces the ActiveX control to be created. If the reader's control is
@@ -51,7 +51,7 @@ Friend Class frmPDFReader
             End If
         End If
     End Sub
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As EventArgs) Handles tsmClose.Click
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmClose.Click
         ' ===============================================================================
         '   Procedure : tsmClose_Click
         ' ===============================================================================
@@ -64,9 +64,9 @@ Friend Class frmPDFReader
     Private Sub tsmPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmPrint.Click
         ' Does nothing until ShowPDFFile has added the control named "AcroPDFPage". Unlike the
         ' navigation handlers, errors from Print are not caught.
-        For Each sptLayoutpanel As Control In Panel1.Controls
-            If sptLayoutpanel.Name = "AcroPDFPage" Then
-                Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+        For Each pageControl As Control In Panel1.Controls
+            If pageControl.Name = "AcroPDFPage" Then
+                Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                 AcroPDFPage.Print()
             End If
         Next
@@ -76,9 +76,9 @@ Friend Class frmPDFReader
     ''' </summary>
     Private Sub tsmFirstPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmFirstPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoFirstPage()
                 End If
             Next
@@ -88,9 +88,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmPreviousPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmPreviousPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoPreviousPage()
                 End If
             Next
@@ -100,9 +100,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmNextPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmNextPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoNextPage()
                 End If
             Next
@@ -112,9 +112,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmLastPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmLastPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoLastPage()
                 End If
             Next

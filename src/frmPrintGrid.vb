@@ -305,8 +305,8 @@ Catch_Exception:
         Dim i As Integer = 0
         ' True hides a column and False shows it. Entries map to columns by position, and an array
         ' longer than the column count throws.
-        For Each intCount As Boolean In OnOff
-            grdPrint.Columns(i).Visible = Not intCount
+        For Each hide As Boolean In OnOff
+            grdPrint.Columns(i).Visible = Not hide
             i += 1
         Next
     End Sub

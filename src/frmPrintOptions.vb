@@ -418,7 +418,7 @@ Friend Class frmPrintOptions
                 'Now we are loading up the form,setup the grid file first
                 _PDFForm.GridFileLocation = FileName
                 ' ShowDialog blocks until the PDF form closes, so the options form is closed only
-                ' after that, in OK_Button_Click_1.
+                ' after that, in OK_Button_Click.
                 _PDFForm.ShowDialog(Me)
 
             End If
@@ -660,7 +660,7 @@ Friend Class frmPrintOptions
         End If
     End Sub
 
-    Private Sub OK_Button_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         PerformAction(_Target)
         ' The form closes after the action whatever its outcome. FormClosed then raises
         ' OptionsClosed.

@@ -4,7 +4,7 @@ Public Class frmVideo
     Private _mainForm As Form
     Private WebBrowser1 As System.Windows.Forms.WebBrowser
 
-    Private Sub frmVideo_FormClosing(ByVal sevdpr As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmVideo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             SaveSettings()
             Try
@@ -34,7 +34,7 @@ Public Class frmVideo
         End Try
     End Sub
 
-    Private Sub frmVideo_Load(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVideo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
            
             ApplySettings()
@@ -90,11 +90,11 @@ Public Class frmVideo
         Busy = False
     End Sub
 
-    Private Sub frmVideo_Shown(sevdpr As Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmVideo_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
         Me.Activate()
     End Sub
-    Private Sub tsmClose_Click(sevdpr As Object, e As System.EventArgs) Handles tsmClose.Click
-        DoClose(sevdpr)
+    Private Sub tsmClose_Click(sender As Object, e As System.EventArgs) Handles tsmClose.Click
+        DoClose(sender)
     End Sub
 
     ''' <summary>
@@ -220,8 +220,8 @@ Public Class frmVideo
         Application.DoEvents()
     End Sub
 
-    Private Sub DoClose(ByVal sevdpr As Object)
-        CloseForm(sevdpr)
+    Private Sub DoClose(ByVal sender As Object)
+        CloseForm(sender)
     End Sub
 
     Private Sub SaveSettings()

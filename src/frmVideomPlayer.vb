@@ -58,7 +58,7 @@ Public Class frmVideomPlayer
     ''' Handlers are removed and the player killed first, with the restart point cleared, so no late
     ''' output or exit restarts a player behind the hidden form.
     ''' </summary>
-    Private Sub frmVideomPlayer_FormClosing(ByVal sevdpr As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmVideomPlayer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             RemoveHandler _vidPlay_Process.OutputDataReceived, AddressOf ProcessOutputHandler
         Catch ex As Exception
@@ -104,7 +104,7 @@ Public Class frmVideomPlayer
 
     End Sub
 
-    Private Sub frmVideomPlayer_Load(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmVideomPlayer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
             ' The log is overwritten on each load. AutoFlush keeps written lines on disk even if
@@ -160,12 +160,12 @@ Public Class frmVideomPlayer
 
     End Sub
   
-    Private Sub frmVideomPlayer_Shown(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmVideomPlayer_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.Activate()
     End Sub
 
 
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As System.EventArgs)
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         'back out future copies of mplayer
         Try
             If _vidPlay_Process.HasExited = False Then

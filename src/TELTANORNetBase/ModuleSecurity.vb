@@ -117,13 +117,13 @@ Public Class AccountClassValidatorPerpay
         ''' </summary>
         Public ReadOnly Property PassedValidation As Boolean
             Get
-                Dim ATest As Boolean = False
+                Dim anyFailed As Boolean = False
                 If _AccountValidationBuffer IsNot Nothing Then
                     For Each retData As ReturnInfo In _AccountValidationBuffer.ReturnData
-                        If retData.ErrorCode <> 0 Then ATest = True
+                        If retData.ErrorCode <> 0 Then anyFailed = True
                     Next
                 End If
-                Return Not ATest
+                Return Not anyFailed
             End Get
         End Property
         Public ReturnData() As ReturnInfo

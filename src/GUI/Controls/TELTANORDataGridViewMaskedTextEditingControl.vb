@@ -52,14 +52,14 @@ Namespace GUI.Controls
             ' The cast yields Nothing only when there is no current cell, so style values are
             ' applied only then are skipped; a current cell of any other cell type throws here
             ' instead.
-            Dim _reviewText As TELTANORDataGridViewMaskedTextCell = CType(Me._dataGridView.CurrentCell, TELTANORDataGridViewMaskedTextCell)
+            Dim maskedCell As TELTANORDataGridViewMaskedTextCell = CType(Me._dataGridView.CurrentCell, TELTANORDataGridViewMaskedTextCell)
 
-            If Not _reviewText Is Nothing Then
-                Me.PromptChar = _reviewText.PromptChar
-                Me.Mask = _reviewText.Mask
-                Me.AllowPromptAsInput = _reviewText.AllowPromptAsInput
-                Me.ResetOnPrompt = _reviewText.ResetOnPrompt
-                Me.ResetOnSpace = _reviewText.ResetOnSpace
+            If Not maskedCell Is Nothing Then
+                Me.PromptChar = maskedCell.PromptChar
+                Me.Mask = maskedCell.Mask
+                Me.AllowPromptAsInput = maskedCell.AllowPromptAsInput
+                Me.ResetOnPrompt = maskedCell.ResetOnPrompt
+                Me.ResetOnSpace = maskedCell.ResetOnSpace
 
                 Me.ForeColor = dataGridViewCellStyle.ForeColor
                 Me.BackColor = dataGridViewCellStyle.BackColor
