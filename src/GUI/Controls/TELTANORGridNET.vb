@@ -1763,7 +1763,7 @@ Public Class TELTANORGridNET
         Dim rsReturn As New ADODB.Recordset
         Dim lngAttributes As ADODB.FieldAttributeEnum = ADODB.FieldAttributeEnum.adFldIsNullable Or ADODB.FieldAttributeEnum.adFldUpdatable
         Dim DGVColumn As DataGridViewColumn
-        Dim lngVariable As ADODB.DataTypeEnum
+        Dim fieldType As ADODB.DataTypeEnum
 
         'Create Recordset fields
         For Each DGVColumn In DGV.Columns
@@ -1778,45 +1778,45 @@ Public Class TELTANORGridNET
 
                 'PIR7159
                 If (DGVColumn.ValueType Is GetType(Boolean)) Then
-                    lngVariable = ADODB.DataTypeEnum.adBoolean
+                    fieldType = ADODB.DataTypeEnum.adBoolean
 
                 ElseIf (DGVColumn.ValueType Is GetType(Byte)) Then
-                    lngVariable = ADODB.DataTypeEnum.adTinyInt
+                    fieldType = ADODB.DataTypeEnum.adTinyInt
 
                 ElseIf (DGVColumn.ValueType Is GetType(Int16)) Then
-                    lngVariable = ADODB.DataTypeEnum.adSmallInt
+                    fieldType = ADODB.DataTypeEnum.adSmallInt
 
                 ElseIf (DGVColumn.ValueType Is GetType(Int32)) Then
-                    lngVariable = ADODB.DataTypeEnum.adInteger
+                    fieldType = ADODB.DataTypeEnum.adInteger
 
                 ElseIf (DGVColumn.ValueType Is GetType(Int64)) Then
-                    lngVariable = ADODB.DataTypeEnum.adBigInt
+                    fieldType = ADODB.DataTypeEnum.adBigInt
 
                 ElseIf (DGVColumn.ValueType Is GetType(Single)) Then
-                    lngVariable = ADODB.DataTypeEnum.adSingle
+                    fieldType = ADODB.DataTypeEnum.adSingle
 
                 ElseIf (DGVColumn.ValueType Is GetType(Double)) Then
-                    lngVariable = ADODB.DataTypeEnum.adDouble
+                    fieldType = ADODB.DataTypeEnum.adDouble
 
                 ElseIf (DGVColumn.ValueType Is GetType(Decimal)) Then
-                    lngVariable = ADODB.DataTypeEnum.adCurrency
+                    fieldType = ADODB.DataTypeEnum.adCurrency
 
                 ElseIf (DGVColumn.ValueType Is GetType(DateTime)) Then
-                    lngVariable = ADODB.DataTypeEnum.adDBDate
+                    fieldType = ADODB.DataTypeEnum.adDBDate
 
                 ElseIf (DGVColumn.ValueType Is GetType(Char)) Then
-                    lngVariable = ADODB.DataTypeEnum.adChar
+                    fieldType = ADODB.DataTypeEnum.adChar
 
                 ElseIf (DGVColumn.ValueType Is GetType(String)) Then
-                    lngVariable = ADODB.DataTypeEnum.adVarWChar
+                    fieldType = ADODB.DataTypeEnum.adVarWChar
 
                 End If
 
 
-                If lngVariable = ADODB.DataTypeEnum.adVarWChar Then
-                    rsReturn.Fields.Append(DGVColumn.Name, lngVariable, 300)
+                If fieldType = ADODB.DataTypeEnum.adVarWChar Then
+                    rsReturn.Fields.Append(DGVColumn.Name, fieldType, 300)
                 Else
-                    rsReturn.Fields.Append(DGVColumn.Name, lngVariable)
+                    rsReturn.Fields.Append(DGVColumn.Name, fieldType)
                 End If
 
                 ' Every field is nullable and updatable, so empty cells can be stored as DBNull.
@@ -2098,13 +2098,13 @@ Public Class TELTANORGridNET
     ''' instance.
     ''' </summary>
     Shared Sub ExportToExcel(ByRef DGV As TELTANORGridNET, Optional ByVal bolSave As Boolean = False, Optional ByVal bolOpen As Boolean = True, Optional ByVal IncludeColumnHeaders As Boolean = False)
-        Dim dblSum As Integer = 0
+        Dim sumColumn As Integer = 0
         Dim rsData As New ADODB.Recordset
         Dim xlapp As New Microsoft.Office.Interop.Excel.Application
         Dim xlsheet As Microsoft.Office.Interop.Excel.Worksheet
         Dim intLoopCounter As Integer
         Dim strArrColumns() As String
-        Dim lngColumnCount As Integer
+        Dim sheetRow As Integer
         Dim i As Integer
         Dim j As Integer
         Dim strSum As String
@@ -2120,14 +2120,14 @@ Public Class TELTANORGridNET
             'Create an MS Excel document
             'Code from the Microsoft Excel HowTo.
             ''************************HOW TO START***********************************
-            lngColumnCount = 1
+            sheetRow = 1
 
             Try
                 xlsheet.Columns.Font.Name = "Times New Roman"
                 If IncludeColumnHeaders Then
                     'Set first line title formats, excludes other rows
-                    xlsheet.Rows.Item(lngColumnCount).Font.Bold = 1
-                    xlsheet.Rows.Item(lngColumnCount).Interior.ColorIndex = 15
+                    xlsheet.Rows.Item(sheetRow).Font.Bold = 1
+                    xlsheet.Rows.Item(sheetRow).Interior.ColorIndex = 15
                 End If
 
                 rsData = CreateRecordSetFromUnboundGrid(DGV)
@@ -2141,21 +2141,21 @@ Public Class TELTANORGridNET
             ReDim strArrColumns(rsData.Fields.Count)
             If IncludeColumnHeaders Then
                 For j = 0 To rsData.Fields.Count - 1
-                    xlsheet.Cells.Item(lngColumnCount, j + 1) = (rsData.Fields.Item(j).Name)
+                    xlsheet.Cells.Item(sheetRow, j + 1) = (rsData.Fields.Item(j).Name)
                     'One column at a time will create the box to put a box around the column only.
-                    xlsheet.Cells.Item(lngColumnCount, j + 1).BorderAround(ColorIndex:=16, Weight:=2)
+                    xlsheet.Cells.Item(sheetRow, j + 1).BorderAround(ColorIndex:=16, Weight:=2)
                 Next
                 ' Data starts below the header row when headers are written; otherwise it starts
                 ' at row 1.
-                lngColumnCount = 2
+                sheetRow = 2
             Else
-                lngColumnCount = 1
+                sheetRow = 1
             End If
             'Copy and paste is not allowed in Office 2007 and up so use this method instead.
             If Val(Mid(xlapp.Version, 1, InStr(1, xlapp.Version, ".") - 1)) > 8 Then
                 ' Reached only when the major version, taken before the first dot, is above 8. For
                 ' example "16.0" gives 16.
-                xlsheet.Range("A" & CStr(lngColumnCount)).CopyFromRecordset(rsData)
+                xlsheet.Range("A" & CStr(sheetRow)).CopyFromRecordset(rsData)
             Else
                 Dim ErrorText As String = "You must use excel 2000 or above, opperation can not continue"
 
@@ -2200,19 +2200,19 @@ Public Class TELTANORGridNET
                 For intLoopCounter = UBound(strArrColumns) To 0 Step -1
                     i = InStr(1, strSum, " ")
                     If i > 0 Then
-                        dblSum = CInt(Mid(strSum, 1, i - 1))
+                        sumColumn = CInt(Mid(strSum, 1, i - 1))
                         i = Len(strSum) - i
                         strSum = Mid(strSum, i - 1)
                     End If
 
-                    If dblSum >= 26 Then
-                        dblSum = dblSum - 26
-                        strArrColumns(intLoopCounter) = "A" & Chr(dblSum + 65)
+                    If sumColumn >= 26 Then
+                        sumColumn = sumColumn - 26
+                        strArrColumns(intLoopCounter) = "A" & Chr(sumColumn + 65)
                     Else
-                        strArrColumns(intLoopCounter) = Chr(dblSum + 65)
+                        strArrColumns(intLoopCounter) = Chr(sumColumn + 65)
                     End If
                     xlsheet.Cells.Item(rsData.RecordCount + 6, strArrColumns(intLoopCounter)).Font.Bold = 1
-                    xlsheet.Cells.Item(rsData.RecordCount + 6, strArrColumns(intLoopCounter)) = "=SUM(" & strArrColumns(intLoopCounter) & lngColumnCount & ":" & strArrColumns(intLoopCounter) & rsData.RecordCount + 4 & ")"
+                    xlsheet.Cells.Item(rsData.RecordCount + 6, strArrColumns(intLoopCounter)) = "=SUM(" & strArrColumns(intLoopCounter) & sheetRow & ":" & strArrColumns(intLoopCounter) & rsData.RecordCount + 4 & ")"
                 Next
             End If
             ''***********System Generated Additions************************************
@@ -2907,16 +2907,16 @@ ExportToXls_Error:
                     Exit Sub
 
                 Else
-                    Dim lngTimeCheck As String
+                    Dim timeText As String
 
-                    lngTimeCheck = String.Format("{0:HHmmss}", e.Value)
+                    timeText = String.Format("{0:HHmmss}", e.Value)
 
                     ' "HHmmss" gives fixed six-digit text, for example "143000" for 14:30:00, so
                     ' text comparison orders times correctly. The standard date text is used
                     ' unless the column has a format and the time lies between 00:00:01 and
                     ' 23:59:59. A midnight value ("000000") or a column with no format therefore
                     ' gets the standard text.
-                    If Not ((lngTimeCheck >= "000001") And (lngTimeCheck <= "235959") And Me.Columns(e.ColumnIndex).DefaultCellStyle.Format.Trim.Length > 0) Then
+                    If Not ((timeText >= "000001") And (timeText <= "235959") And Me.Columns(e.ColumnIndex).DefaultCellStyle.Format.Trim.Length > 0) Then
 
                         ' Error was being generated because the value in the cell was null.
                         ' Code below resolves this issue
