@@ -193,9 +193,7 @@ Partial Friend Class frmAbout
         If TELTANORNetBase.TELTANORGlobal.AdditionalSocketsServerInfo.Count > 0 Then
 
             For Each pair As KeyValuePair(Of String, TELTANORNetBase.TELTANORSocketProxy.ServerVersionInfo) In TELTANORNetBase.TELTANORGlobal.AdditionalSocketsServerInfo
-                Dim bavailable = pair.Value
-
-                sTmp = bavailable.VersionDetail
+                sTmp = pair.Value.VersionDetail
                 sTmp = " Server: " & RTrim(Mid(sTmp, 1, 8)) & " " & RTrim(Mid(sTmp, 11, 7)) & " " & Mid(sTmp, 30, 20)
                 If Not String.IsNullOrEmpty(sTmp) Then sAppSvrVersions &= sTmp & vbCrLf
             Next

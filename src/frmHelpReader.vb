@@ -319,8 +319,8 @@ Public Class frmHelpReader
     ''' </summary>
     Private Sub ApplySettings()
         Try
-            Me.Height = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-HEIGHT".ToLower(), CStr(500)))
-            Me.Width = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-WIDTH".ToLower(), CStr(600)))
+            Me.Height = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-HEIGHT".ToLower(), "500"))
+            Me.Width = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-WIDTH".ToLower(), "600"))
             If Me.Height < 500 Then
                 If Screen.PrimaryScreen.Bounds.Height > 500 Then
                     Me.Height = 500
@@ -336,13 +336,13 @@ Public Class frmHelpReader
                 End If
             End If
             Dim formLocation As New Point
-            formLocation.X = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-TOP".ToLower(), CStr(0)))
+            formLocation.X = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-TOP".ToLower(), "0"))
             ' X is kept only if it is between 1 and both the form width and the screen width.
             ' With width 611, a stored 620 becomes 0.
             If Me.Width - formLocation.X < 0 Or formLocation.X < 1 Or formLocation.X > Screen.PrimaryScreen.Bounds.Width Then
                 formLocation.X = 0
             End If
-            formLocation.Y = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-LEFT".ToLower(), CStr(0)))
+            formLocation.Y = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-LEFT".ToLower(), "0"))
             ' Y is kept only if it is between 0 and both the form height and the screen height.
             If Me.Height - formLocation.Y < 0 Or formLocation.Y < 0 Or formLocation.Y > Screen.PrimaryScreen.Bounds.Height Then
                 formLocation.Y = 0

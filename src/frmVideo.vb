@@ -106,7 +106,7 @@ Public Class frmVideo
         Try
             Me.WebBrowser1 = New System.Windows.Forms.WebBrowser
             With Me.WebBrowser1
-                .Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+                .Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
                 .Dock = Windows.Forms.DockStyle.Bottom
                 .IsWebBrowserContextMenuEnabled = False
                 .Location = New System.Drawing.Point(0, 28)
@@ -240,8 +240,8 @@ Public Class frmVideo
         Try
             ' The defaults of 500 x 600 are raised to the minimum below, so a first run opens at
             ' 1020 x 763 on a large screen.
-            Me.Height = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-HEIGHT".ToLower, CStr(500)))
-            Me.Width = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-WIDTH".ToLower, CStr(600)))
+            Me.Height = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-HEIGHT".ToLower, "500"))
+            Me.Width = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-WIDTH".ToLower, "600"))
             If Me.Height < 763 Then
                 If Screen.PrimaryScreen.Bounds.Height > 763 Then
                     Me.Height = 763
@@ -257,12 +257,12 @@ Public Class frmVideo
                 End If
             End If
             Dim pt As New Point
-            pt.X = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-TOP".ToLower, CStr(0)))
+            pt.X = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-TOP".ToLower, "0"))
             ' A stored position outside the checked range falls back to 0.
             If Me.Width - pt.X < 0 Or pt.X < 1 Or pt.X > Screen.PrimaryScreen.Bounds.Width Then
                 pt.X = 0
             End If
-            pt.Y = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-LEFT".ToLower, CStr(0)))
+            pt.Y = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-LEFT".ToLower, "0"))
             If Me.Height - pt.Y < 0 Or pt.Y < 0 Or pt.Y > Screen.PrimaryScreen.Bounds.Height Then
                 pt.Y = 0
             End If

@@ -252,9 +252,9 @@ Public Class frmVideomPlayer
         Try
             ' Defaults are volume 25, height 500 and width 600. The checks below raise a too small
             ' size to at least 763 by 1020, or to the screen size less 10.
-            tbVolume.Value = SettingValue("GENERAL", "mPlayer-volume".ToLower, CStr(25))
-            Me.Height = SettingValue("GENERAL", "mPlayer-HEIGHT".ToLower, CStr(500))
-            Me.Width = SettingValue("GENERAL", "mPlayer-WIDTH".ToLower, CStr(600))
+            tbVolume.Value = SettingValue("GENERAL", "mPlayer-volume".ToLower, "25")
+            Me.Height = SettingValue("GENERAL", "mPlayer-HEIGHT".ToLower, "500")
+            Me.Width = SettingValue("GENERAL", "mPlayer-WIDTH".ToLower, "600")
             If Me.Height < 763 Then
                 If Screen.PrimaryScreen.Bounds.Height > 763 Then
                     Me.Height = 763
@@ -271,10 +271,10 @@ Public Class frmVideomPlayer
             End If
             Dim theLoc As System.Drawing.Point
             theLoc = New System.Drawing.Point
-            theLoc.X = SettingValue("GENERAL", "mPlayer-TOP".ToLower, CStr(0))
+            theLoc.X = SettingValue("GENERAL", "mPlayer-TOP".ToLower, "0")
             ' A stored coordinate outside the checked range falls back to 0.
             If (Me.Width - theLoc.X) < 0 Or theLoc.X < 1 Or theLoc.X > Screen.PrimaryScreen.Bounds.Width Then theLoc.X = 0
-            theLoc.Y = SettingValue("GENERAL", "mPlayer-LEFT".ToLower, CStr(0))
+            theLoc.Y = SettingValue("GENERAL", "mPlayer-LEFT".ToLower, "0")
             If (Me.Height - theLoc.Y) < 0 Or theLoc.Y < 0 Or theLoc.Y > Screen.PrimaryScreen.Bounds.Height Then theLoc.Y = 0
             Me.Location = theLoc
         Catch ex As Exception

@@ -20,8 +20,7 @@ Module modGlobal
     ''' Each call builds a new brush.
     ''' </summary>
     Public Function ColorToWPFBrush(ByVal dcl As Color) As System.Windows.Media.SolidColorBrush
-        Dim WPFColor As System.Windows.Media.Color = DrawingColorToMediaColor(dcl)
-        Return New System.Windows.Media.SolidColorBrush(WPFColor)
+        Return New System.Windows.Media.SolidColorBrush(DrawingColorToMediaColor(dcl))
     End Function
     Public Function DrawingColorToMediaColor(ByVal dcl As Color) As System.Windows.Media.Color
         Return System.Windows.Media.Color.FromArgb(dcl.A, dcl.R, dcl.G, dcl.B)

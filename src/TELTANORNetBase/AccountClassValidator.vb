@@ -939,7 +939,7 @@ Public Class AccountClassValidator
         _District = New LorroZo.Databases.GLDSYS.DISTRICT(Nothing)
 
         Dim myTask As New ServerTaskInfo("GLD", "GLD", "GENERAL")
-        Dim Request As New ServerCommandInfo(myTask, "04", "06", "00", "N", cmdInfo)
+        Dim Request As New ServerCommandInfo(myTask, STR_04, STR_06, STR_00, "N", cmdInfo)
 
         theGLDSocket.SendCommand(myTask, Request)
 
@@ -1083,7 +1083,7 @@ Public Class AccountClassValidator
 
         Dim myTask = New ServerTaskInfo("GLD", "AP", "GENERAL")
         CurrSocket.SendCommand(myTask, _
-                               New ServerCommandInfo(myTask, "10", "06", "00", "N", buff))
+                               New ServerCommandInfo(myTask, STR_10, STR_06, STR_00, "N", buff))
 
         ' ProcessGetAdditionalAcctClassValidationInfo clears _IsProcessing in its Finally.
         While _IsProcessing

@@ -210,10 +210,8 @@ Public Class AccountClassValidatorPerpay
             CurrSocketCallback.SuppressStatus = True
             AddHandler CurrSocketCallback.NotifyReceiveComplete, AddressOf ProcessValidAccountNumbers
             AddHandler CurrSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
-            Dim myTaskInfo As New ServerTaskInfo
-            Dim myCmdinfo As New ServerCommandInfo
-            myTaskInfo = New ServerTaskInfo("HRE", "HRPPMN", "GENERAL")
-            myCmdinfo = New ServerCommandInfo(myTaskInfo, "15", "01", "00", "Y", msg)
+            Dim myTaskInfo As New ServerTaskInfo("HRE", "HRPPMN", "GENERAL")
+            Dim myCmdinfo As New ServerCommandInfo(myTaskInfo, "15", "01", "00", "Y", msg)
             SearchSocket.SendCommand(myTaskInfo, myCmdinfo)
 
             ' No time limit here: only a status 03 or 04 reply or NotifyServerTimeout ends the

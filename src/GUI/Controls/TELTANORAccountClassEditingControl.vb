@@ -252,9 +252,9 @@ Public Class TELTANORAccountClassCell
                 ' The length comes from the district's AcctclassLen, read late-bound. With 6, the
                 ' row gets "??????", or six spaces below. Zero gives an empty string, and a
                 ' negative length throws.
-                Return (New [String](CType("?", Char), CInt(dist.AcctclassLen)))
+                Return (New [String]("?"c, CInt(dist.AcctclassLen)))
             Else
-                Return (New [String](CType(" ", Char), CInt(dist.AcctclassLen)))
+                Return (New [String](" "c, CInt(dist.AcctclassLen)))
             End If
 
         End Get

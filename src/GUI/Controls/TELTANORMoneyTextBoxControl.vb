@@ -523,9 +523,8 @@ Public Class TELTANORMoneyTextBoxControl
             If (m.Msg = WM_COPY) Then
                 RaiseEvent AfterTextCopy(Me, New EventArgs())
             ElseIf (m.Msg = WM_PASTE) Then
-                Dim evtArg As EventArgs = New EventArgs()
                 'raise after paste to clipboard event 
-                RaiseEvent AfterTextPaste(Me, evtArg)
+                RaiseEvent AfterTextPaste(Me, New EventArgs())
                 ' The original clipboard content is restored only after AfterTextPaste runs, so
                 ' handlers of that event still see the cleaned clipboard text.
                 If oDataObject IsNot Nothing Then

@@ -142,7 +142,7 @@ Public Class TELTANORTextBoxList
                 For idx = 0 To _Items.Length - 1
                     If _Items(idx) IsNot Nothing Then
                         If _Items(idx).Contains("~") Then
-                            arrLineItem = _Items(idx).Split(CType("~", Char))
+                            arrLineItem = _Items(idx).Split("~"c)
                             strCode = arrLineItem(0).Trim
                             strDesc = arrLineItem(1).Trim
 
@@ -278,7 +278,7 @@ Public Class TELTANORTextBoxList
 
                 For idx = 0 To _Items.Length - 1
                     If _Items(idx).Contains("~") Then
-                        arrLineItem = _Items(idx).Split(CType("~", Char))
+                        arrLineItem = _Items(idx).Split("~"c)
                         strCode = arrLineItem(0).Trim.PadRight(lngth, " "c)
                         strDesc = arrLineItem(1).Trim
                         strDisp = strCode + " - " + strDesc
