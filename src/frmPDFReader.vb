@@ -183,7 +183,7 @@ Friend Class frmPDFReader
         ' ======================================================================
         ' filename (String): PDF file (including path)
         ' ======================================================================
-        '   CheckPDF Revisions:  14 Feb 2018, changes for Adobe PDF not downloading issue 83
+        '   CheckPDF Revisions:  14 Feb 2018, changes for Adobe PDF not downloading
         ' ================================================================================================
         '
         ' Check to see if Adobe Acrobat Reader is Installed

@@ -48,7 +48,6 @@ Public Class TELTANORGridNET
     Friend gImportBypassRowsWithDuplicateData As Boolean = False
     Friend gImportMaximumRows As Integer = 10000
     Friend gImportProcessEveryAcctLine As Boolean = False
-    'AM2011UK01-11,12
     Friend gImportAllowFixedLengthFile As Boolean = False
     Friend gImportFixedLengthFileFilterCol As Integer = -1
     Friend gImportFixedLengthFileFilter As String = ""
@@ -317,7 +316,7 @@ Public Class TELTANORGridNET
         End Get
     End Property
 
-    'AM2010UK01-5 Restoring method to redraw columns when data extends beyond page
+    'Restoring method to redraw columns when data extends beyond page
     Private _ColumnType As GridColumnType
     Enum GridColumnType
         eNone = 0
@@ -675,7 +674,7 @@ Public Class TELTANORGridNET
         End Get
     End Property
 
-    'AM2010UK01-5 See FR 52890 & 52987,Restoring method to redraw columns when data extends beyond page
+    'Restoring method to redraw columns when data extends beyond page
 
 
     Public Property GridBold() As Boolean
@@ -711,18 +710,17 @@ Public Class TELTANORGridNET
     ' Need to set the Display Index for a frozen column to 0
     '
 
-    '(JIRA AM2010UK02-7) - The Column Sort functionality was changed to sort the Display Index, but normal sort 
+    'The Column Sort functionality was changed to sort the Display Index, but normal sort 
     'will sort the Column index.
 
     'The Display Index property ensures that the data columns remain in the order that the user expects, regardless
     'of where other underlying program logic adds columns.
 
-    ' AJW1208001-3,4 
     'Modified UpdateDiplayIndices to start at 0 rather than 1
     'This changes how the createcolumns for the grid displays the columns in the grid
     'Inserting a '0' at the first load before other columns are inserted 
 
-    'ALM #8904 Minimize cycling through excessive loops.
+    'Minimize cycling through excessive loops.
 
     Friend Sub UpdateDisplayIndices()
         ' Gives visible columns consecutive display positions from 0 in column Index order, so any
@@ -739,7 +737,6 @@ Public Class TELTANORGridNET
         End With
     End Sub
 
-    'IR1212000
     ' This routine needs to be run once colmns width has changed
     ' and before a print run.
     ' Need to set the Display Index for a frozen column to 0
@@ -1632,7 +1629,7 @@ Public Class TELTANORGridNET
         If WriteColumnHeaderNames = True Then
             ' The delimiter goes only between fields, with none after the last.
             For intCounter = 0 To DGVColumnCount
-                'PIR 4477 : remove comma from string
+                'remove comma from string
                 RowStr = RowStr & Replace(ColummnsArr(intCounter).HeaderText, Delimiter, "") & IIf(intCounter < DGVColumnCount, Delimiter, "")
             Next
             writer.WriteLine(RowStr)
@@ -1642,7 +1639,7 @@ Public Class TELTANORGridNET
         For intRowCounter = 0 To DGV.Rows.Count - 1
             RowStr = ""
             For intCounter = 0 To DGVColumnCount
-                'PIR 4477 : remove comma from string
+                'remove comma from string
                 RowStr = RowStr & Replace(DGV.Rows(intRowCounter).Cells(ColummnsArr(intCounter).Index).Value, Delimiter, "") & IIf(intCounter < DGVColumnCount, Delimiter, "")
             Next
             writer.WriteLine(RowStr)
@@ -1776,7 +1773,6 @@ Public Class TELTANORGridNET
                 ' string data to be put in the cells.
 
 
-                'PIR7159
                 If (DGVColumn.ValueType Is GetType(Boolean)) Then
                     fieldType = ADODB.DataTypeEnum.adBoolean
 
@@ -1837,7 +1833,7 @@ Public Class TELTANORGridNET
             For Each DGVColumn In DGV.Columns
                 If DGVColumn.Visible = True Then
 
-                    'PIR7159-If the cell value is empty, set the recordset 
+                    'If the cell value is empty, set the recordset 
                     'field value to null, else set it to the cell value.
                     If row.Cells(DGVColumn.Name).Value.ToString = "" Then
 
@@ -2029,7 +2025,7 @@ Public Class TELTANORGridNET
                 Next dgvColumn
             End If
 
-            'PIR 4477 : Export the grid column header to Excel 
+            'Export the grid column header to Excel 
             For intRowCounter = 0 To DGV.RowCount - 1
                 intCounter = 0
                 Dim dgvColumn As DataGridViewColumn
