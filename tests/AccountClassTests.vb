@@ -118,5 +118,12 @@ Public Class AccountClassTests
             Assert.Equal("98?-65-43??", ed.GetEditingControlFormattedValue(DataGridViewDataErrorContexts.Commit))
             Assert.True(ed.EditingControlValueChanged)
         End Using
+        ' Text set before the editor has its grid still reaches TextChanged subscribers.
+        Dim loose As New TELTANORAccountClassEditingControl
+        TELTANORAccountClass.SetUpWithDistrict(loose, District(), False)
+        Dim n As Integer = 0
+        AddHandler loose.TextChanged, Sub() n += 1
+        loose.Text = "123456789"
+        Assert.True(n > 0)
     End Sub
 End Class

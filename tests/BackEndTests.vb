@@ -92,6 +92,8 @@ Public Class BackEndTests
         Assert.Equal({0, 2, 0}, buf.ReturnData.Select(Function(r) r.ErrorCode).ToArray)
         Assert.Equal("100-10-5200", buf.ReturnData(1).FormattedAccount.Trim)
         Assert.Equal("Account not open", buf.ReturnData(1).ErrorText.Trim)
+        Assert.Null(buf.ReturnData(0).ErrorMessage)
+        Assert.EndsWith("(Err Code: 0002)", buf.ReturnData(1).ErrorMessage)
     End Sub
 
     <Fact>
@@ -103,6 +105,11 @@ Public Class BackEndTests
             f.Size = New Size(200, 200)
             SaveCustomSettings.LoadFormSettings(f, 500, 400)
             Assert.Equal(New Rectangle(40, 50, 420, 330), f.Bounds)
+            f.Location = New Point(-8, 50) ' a window hanging off the left edge
+            SaveCustomSettings.SaveFormSettings(f)
+            f.Location = New Point(0, 0)
+            SaveCustomSettings.LoadFormSettings(f, 500, 400)
+            Assert.Equal(New Point(-8, 50), f.Location)
         End Using
         Dim g1 As New LorroZo.GUI.Controls.TELTANORGridNET, g2 As New LorroZo.GUI.Controls.TELTANORGridNET
         For Each g In {g1, g2}

@@ -200,6 +200,7 @@ Public Class GridOutputTests
         For i As Integer = 1 To 120
             g.Rows.Add("Row " & i, "C" & i, CDec(i))
         Next
+        g.ColumnHeadersDefaultCellStyle.Font = New Font(FontFamily.GenericSansSerif, 24) ' rows keep the grid's font
         Dim doc As New PrintDocument With {.PrintController = New PreviewPrintController()}
         Dim printer As New TELTANORGridNETPrinter(g, doc, True, True, "Grid Title", New Font(FontFamily.GenericSansSerif, 18), Color.Black, True)
         Dim pages As Integer = 0
