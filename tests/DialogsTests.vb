@@ -136,6 +136,13 @@ Public Class DialogsTests
         Assert.Equal("P", about.GetFieldFromPackage(PackageFile, "$Installation Flag"))
         Assert.Equal("", about.GetFieldFromPackage(PackageFile, "$Nothing Here"))
         Assert.Null(about.GetFieldFromPackage(PackageFile & ".missing", "$version"))
+        ' The USERSEC grid's menu item for the documentation menu, with no current row in the grid.
+        Dim req As New List(Of String)
+        Dim onHelp As TELTANORClass.HelpRequestedEventHandler = Sub(a, b, k, t) req.Add(a)
+        AddHandler TELTANORClass.HelpRequested, onHelp
+        about.GetType().GetMethod("HelpRequestMenuHandler", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(about, {New MenuItem("Open Documentation Menu [F2]"), EventArgs.Empty})
+        RemoveHandler TELTANORClass.HelpRequested, onHelp
+        Assert.Equal({"showmain"}, req)
     End Sub
 
     Private Shared Function Cells(g As DataGridView, row As Integer) As String
@@ -177,7 +184,7 @@ Public Class DialogsTests
             For Each n In {"lblAppVersion", "lblConnectionID", "lblXDSVersion", "lblUsername", "lblDistSiteYear", "lblInstallType", "lblBuildDateTime"}
                 text(n) = Find(Of Control)(f, n).Text
             Next
-            For Each n In {"optUsers", "optPatchHistory"}
+            For Each n In {"optPackageDescription", "optUsers", "optPatchHistory"}
                 Find(Of RadioButton)(f, n).Checked = True : text(n) = Find(Of TextBox)(f, "txtFileVersion").Text
             Next
             Dim files = Find(Of DataGridView)(f, "dgvFileVersion")
@@ -231,6 +238,7 @@ Public Class DialogsTests
         Assert.Equal("District: 07  Site: 001  Year: 12  GS: R  AppID:   ModuleID: ", text("lblDistSiteYear"))
         Assert.Equal("Production", text("lblInstallType"))
         Assert.Equal("Release build 0301 of the 12.4 line", text("lblBuildDateTime"))
+        Assert.StartsWith("Version: 12.4.0301" & vbCrLf & vbCrLf & "Build Version: 03/01/2012 09:15:00", text("optPackageDescription"))
         Assert.Contains("PAYADM   Payroll administrator", text("optUsers"))
         Assert.StartsWith("12.4.0215  Purchasing", text("optPatchHistory"))
         Assert.Equal(",LorroZo.dll,LorroZo.Stubs.dll", text("files")) ' and the empty new row
