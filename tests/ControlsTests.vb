@@ -50,14 +50,34 @@ Public Class ControlsTests
             c.ShowAssociateLabel()
             Assert.Same(f, c.AssociateLabel.Parent)
             Assert.True(c.AssociateLabel.Right <= c.Left)
+            Dim caption = c.AssociateLabel.Bounds
             Fire(c, "OnDropDown", EventArgs.Empty)
             Assert.True(c.Width > 60 AndAlso c.Right = 260, $"grown to {c.Bounds}")
+            Assert.Equal(caption, c.AssociateLabel.Bounds) ' grown over its caption, which stays put
             c.SelectedIndex = 0
             c.Editable = False
             Assert.Equal(Color.LemonChiffon, c.BackColor)
             Dim k As New KeyEventArgs(Keys.Down)
             Fire(c, "OnKeyDown", k)
             Assert.True(k.SuppressKeyPress)
+            c.AddItem("No tag", CObj(Nothing)) : c.AddItem(CObj(Nothing))
+            Assert.False(c.ContainsTag("3")) : Assert.False(c.ContainsItem(CObj(3)))
+            Assert.Equal("abc", (New SharedClasses.TELTANORListItem With {.ListItemObject = "abc"}).ToString)
+            c.HasAssociateLabel = False
+            c.AssociateLabelPosition = E.TELTANORCaptionlabelPosition.teltanorLabelRightOfCntrol
+            Assert.Null(c.AssociateLabel.Parent) ' switched off, it stays off
+        End Using
+        Dim d As New TELTANORComboBox With {.Location = New Point(200, 50), .HasAssociateLabel = True, .AssociateLabelText = "Pick:"}
+        Dim t As New TELTANORTextBox With {.Location = New Point(200, 90), .HasAssociateLabel = True, .AssociateLabelText = "Qty"}
+        Dim p As New TELTANORDateTimePicker With {.Location = New Point(200, 130)}
+        Using f As New Form With {.StartPosition = FormStartPosition.Manual}
+            f.Controls.AddRange({d, t, p})
+            Dim tm As New Timer With {.Interval = 200}
+            AddHandler tm.Tick, Sub() f.DialogResult = DialogResult.OK
+            tm.Start() : f.ShowDialog() : f.ShowDialog() : tm.Dispose() ' a dialog shown twice keeps its captions and the date entry box
+            Assert.Same(f, d.AssociateLabel.Parent) : Assert.False(d.AssociateLabel.IsDisposed)
+            Assert.Same(f, t.AssociateLabel.Parent) : Assert.False(t.AssociateLabel.IsDisposed)
+            Assert.Same(f, p.MaskedTB.Parent) : Assert.False(p.MaskedTB.IsDisposed)
         End Using
     End Sub
 
@@ -142,6 +162,19 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TextBoxListAsListBoxPreselectsTypedCode()
+        Dim l As New TELTANORTextBoxList With {.Name = "lb", .Location = New Point(10, 10), .MaxLength = 4,
+            .DisplayOption = TELTANORTextBoxList.DisplayOptions.ShowAsListBoxControl}
+        Using f = Host(l)
+            Assert.Equal(0, l.Add("A", "Alpha")) : Assert.Equal(1, l.Add("B", "Beta"))
+            Fire(l, "OnKeyUp", New KeyEventArgs(Keys.Down)) ' before the list is first built
+            l.Text = "B" : l.Focus()
+            Fire(l, "OnKeyDown", New KeyEventArgs(Keys.Enter)) ' opens the list on the typed code
+            Assert.Equal(1, l.SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MoneyBoxFormatsToPrecisionAndFlagsAmountsOutOfRange()
         Dim m As New TELTANORMoneyTextBoxControl With {.DisplayCommas = True, .MoneyPrecision = 3, .MaxAmount = 100, .MaxMinErrorChecking = True, .MaxMinErrorLock = True}
         Using f = Host(m)
@@ -152,6 +185,11 @@ Public Class ControlsTests
             Assert.True(f.ValidateChildren())
             Dim k As New KeyPressEventArgs("-"c)
             Fire(m, "OnKeyPress", k) : Assert.True(k.Handled) ' negatives not allowed
+            k = New KeyPressEventArgs(ChrW(3)) : Fire(m, "OnKeyPress", k) : Assert.False(k.Handled) ' Ctrl+C
+            m.UnformattedValue = "123456" : Assert.Equal("123.456", m.Text)
+            m.ClipText = "-12.34" : Assert.Equal("-000012340", m.UnformattedValue)
+            m.UnformattedValue = "-000012340" : Assert.Equal("-12.340", m.Text) ' and back
+            Dim z As New TELTANORMoneyTextBoxControl : z.ClipText = "0.5" : Assert.Equal("0.50", z.Text) ' commas off
         End Using
     End Sub
 
@@ -162,6 +200,12 @@ Public Class ControlsTests
             Fire(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             c.Checked = True
             Assert.False(c.Checked)
+            Fire(c, "OnKeyDown", New KeyEventArgs(Keys.Space)) : Fire(c, "OnKeyUp", New KeyEventArgs(Keys.Space))
+            Assert.False(c.Checked)
+            Fire(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Fire(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 300, 300, 0)) ' released off the box
+            c.Checked = True
+            Assert.True(c.Checked)
         End Using
     End Sub
 
@@ -188,6 +232,11 @@ Public Class ControlsTests
             Assert.Equal(2, cc.RowCount)
             Assert.Equal(a.Bottom + 4, b.Top)
             Assert.Same(b, cc(1))
+            Dim c As New TextBox With {.Multiline = True, .Height = 60}
+            cc.AddRow(New TextBox) : cc.RemoveAt(2) : cc.RemoveAt(1) ' the last rows taken off
+            cc.AddRow(c, 4)
+            Assert.Same(c, cc(1)) ' not the removed b
+            Assert.Equal(a.Bottom + 4, c.Top) ' just below a, whatever c's height
         End Using
     End Sub
 
@@ -226,6 +275,8 @@ Public Class ControlsTests
             Next
             Pump(700)
             Assert.Equal({"abc"}, got.ToArray())
+            s.Controls.Find("txtSearch", True)(0).Text = "" : Pump(700) ' emptied: the placeholder comes back, the query is empty
+            Assert.Equal({"abc", ""}, got.ToArray())
         End Using
     End Sub
 
@@ -236,10 +287,18 @@ Public Class ControlsTests
         Dim g As New DataGridView With {.Size = New Size(480, 200), .AllowUserToAddRows = False}
         g.Columns.AddRange(New TELTANORTextBoxColumn With {.Name = "t"}, New TELTANORUpDownColumn With {.Name = "up"},
             New TELTANORDatePickerColumn With {.Name = "d"}, New DataGridViewColumn(New TELTANORDataGridViewMaskedTextCell With {.Mask = "000-00"}),
-            New TELTANORProgressBarColumn With {.Name = "p"})
+            New TELTANORProgressBarColumn With {.Name = "p"}, New TELTANORMoneyTextBoxColumn With {.Name = "m"})
         Using f = Host(g)
-            g.Rows.Add("x", "1", New Date(2024, 1, 2), "12345", 40)
+            g.Rows.Add("x", "1", New Date(2024, 1, 2), "12345", 40, "12.5")
+            Assert.Equal("12.5", g(5, 0).FormattedValue) ' a money cell outside a TELTANORGridNET
             Assert.Throws(Of InvalidCastException)(Sub() g.Columns(0).CellTemplate = New DataGridViewCheckBoxCell)
+            For Each i In {0, 1, 4, 5} ' text box, up-down, progress and money columns take only their own cells
+                Assert.Throws(Of InvalidCastException)(Sub() g.Columns(i).CellTemplate = New DataGridViewTextBoxCell)
+            Next
+            g.CurrentCell = g(3, 0)
+            Dim mt As New TELTANORDataGridViewMaskedTextEditingControl With {.EditingControlDataGridView = g}
+            mt.Text = "99999"
+            Assert.Equal("12345", g(3, 0).Value) ' written only on commit
             g.CurrentCell = g(2, 0)
             Dim dp As New TELTANORDateTimePickerEditingControl With {.EditingControlDataGridView = g}
             dp.Value = New Date(2025, 6, 7)
@@ -255,6 +314,7 @@ Public Class ControlsTests
             tb.Text = "typed"
             Assert.True(tb.EditingControlValueChanged)
             Assert.Equal("typed", tb.GetEditingControlFormattedValue(DataGridViewDataErrorContexts.Commit))
+            Assert.False(tb.EditingControlWantsInputKey(Keys.Tab, True)) ' Tab goes to the grid
         End Using
     End Sub
 
