@@ -34,7 +34,7 @@ Public Class frmHelpReader
     ''' The close is cancelled and the form hidden, so the instance and its tabs are reused on the
     ''' next ShowPDFFile. Settings are saved on every close attempt.
     ''' </summary>
-    Private Sub frmHelpReaderData_FormClosing(ByVal sevdpr As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmHelpReaderData_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
         e.Cancel = True
         Me.Hide()
@@ -50,7 +50,7 @@ Public Class frmHelpReader
         End If
     End Sub
 
-    Private Sub frmHelpReaderData_Load(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmHelpReaderData_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ApplySettings()
         SetupMenuIcons()
         _mnuReturnToReaderWindow.Visible = True
@@ -85,11 +85,11 @@ Public Class frmHelpReader
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' A window above the top edge or below the primary screen is pulled back to 1.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then
+                    ' A window above or below all screens is pulled back to 1.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then
                         Me.Top = 1
                     End If
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then
                         Me.Left = 1
                     End If
                 End If
@@ -100,12 +100,12 @@ Public Class frmHelpReader
         End If
     End Sub
 
-    Private Sub frmHelpReaderData_Shown(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub frmHelpReaderData_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Activate()
     End Sub
 
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As EventArgs) Handles tsmClose.Click
-        DoClose(sevdpr)
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmClose.Click
+        DoClose(sender)
     End Sub
 
     ''' <summary>
@@ -297,8 +297,8 @@ Public Class frmHelpReader
         Application.DoEvents()
     End Sub
 
-    Private Sub DoClose(ByVal sevdpr As Object)
-        CloseForm(sevdpr)
+    Private Sub DoClose(ByVal sender As Object)
+        CloseForm(sender)
     End Sub
 
     ''' <summary>
@@ -319,8 +319,8 @@ Public Class frmHelpReader
     ''' </summary>
     Private Sub ApplySettings()
         Try
-            Me.Height = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-HEIGHT".ToLower(), CStr(500)))
-            Me.Width = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-WIDTH".ToLower(), CStr(600)))
+            Me.Height = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-HEIGHT".ToLower(), "500"))
+            Me.Width = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-WIDTH".ToLower(), "600"))
             If Me.Height < 500 Then
                 If Screen.PrimaryScreen.Bounds.Height > 500 Then
                     Me.Height = 500
@@ -336,13 +336,13 @@ Public Class frmHelpReader
                 End If
             End If
             Dim formLocation As New Point
-            formLocation.X = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-TOP".ToLower(), CStr(0)))
+            formLocation.X = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-TOP".ToLower(), "0"))
             ' X is kept only if it is between 1 and both the form width and the screen width.
             ' With width 611, a stored 620 becomes 0.
             If Me.Width - formLocation.X < 0 Or formLocation.X < 1 Or formLocation.X > Screen.PrimaryScreen.Bounds.Width Then
                 formLocation.X = 0
             End If
-            formLocation.Y = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-LEFT".ToLower(), CStr(0)))
+            formLocation.Y = CInt(TELTANORNetBase.QSSXDSProxy.SettingValue("GENERAL", "frmHelpReader-LEFT".ToLower(), "0"))
             ' Y is kept only if it is between 0 and both the form height and the screen height.
             If Me.Height - formLocation.Y < 0 Or formLocation.Y < 0 Or formLocation.Y > Screen.PrimaryScreen.Bounds.Height Then
                 formLocation.Y = 0

@@ -22,13 +22,14 @@ Friend Class frmPDFReader
     Public Sub New()
         InitializeComponent()
     End Sub
-    Private Sub frmPDFReaderData_Load(ByVal sevdpr As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmPDFReaderData_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         SetupMenuIcons()
         Try
             ' Reading Handle forces the ActiveX control to be created. If the reader's control is
             ' not registered, this throws, so the flag stays False.
-            Dim AcroPDFPageTest As New AxAcroPDFLib.AxAcroPDF
-            Dim strObject As String = AcroPDFPageTest.Handle.ToString
+            Using AcroPDFPageTest As New AxAcroPDFLib.AxAcroPDF
+                Dim strObject As String = AcroPDFPageTest.Handle.ToString
+            End Using
             _Adobe_Found = True
         Catch ex As Exception
             _Adobe_Found = False
@@ -37,20 +38,20 @@ Friend Class frmPDFReader
     Private Sub frmPDFReader_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         If Me.WindowState = FormWindowState.Normal Then
             ' Enforces a minimum size of 600 x 500 in the Normal state and keeps the top-left
-            ' corner inside the primary screen's bounds.
+            ' corner inside the bounds of all screens.
             If Me.Height < 500 Then Me.Height = 500
             If Me.Width < 600 Then Me.Width = 600
-            ' The position is checked against the primary screen only. A window whose Top or Left
-            ' lies past those bounds is moved back to 1.
-            If Me.Top < 1 Or Me.Top > System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height Then
+            ' The position is checked against the virtual screen of all monitors. A window whose
+            ' Top or Left lies past those bounds is moved back to 1.
+            If Me.Top < System.Windows.Forms.SystemInformation.VirtualScreen.Top Or Me.Top > System.Windows.Forms.SystemInformation.VirtualScreen.Bottom Then
                 Me.Top = 1
             End If
-            If Me.Left < 1 Or Me.Left > System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width Then
+            If Me.Left < System.Windows.Forms.SystemInformation.VirtualScreen.Left Or Me.Left > System.Windows.Forms.SystemInformation.VirtualScreen.Right Then
                 Me.Left = 1
             End If
         End If
     End Sub
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As EventArgs) Handles tsmClose.Click
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmClose.Click
         ' ===============================================================================
         '   Procedure : tsmClose_Click
         ' ===============================================================================
@@ -63,9 +64,9 @@ Friend Class frmPDFReader
     Private Sub tsmPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmPrint.Click
         ' Does nothing until ShowPDFFile has added the control named "AcroPDFPage". Unlike the
         ' navigation handlers, errors from Print are not caught.
-        For Each sptLayoutpanel As Control In Panel1.Controls
-            If sptLayoutpanel.Name = "AcroPDFPage" Then
-                Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+        For Each pageControl As Control In Panel1.Controls
+            If pageControl.Name = "AcroPDFPage" Then
+                Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                 AcroPDFPage.Print()
             End If
         Next
@@ -75,9 +76,9 @@ Friend Class frmPDFReader
     ''' </summary>
     Private Sub tsmFirstPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmFirstPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoFirstPage()
                 End If
             Next
@@ -87,9 +88,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmPreviousPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmPreviousPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoPreviousPage()
                 End If
             Next
@@ -99,9 +100,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmNextPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmNextPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoNextPage()
                 End If
             Next
@@ -111,9 +112,9 @@ Friend Class frmPDFReader
     End Sub
     Private Sub tsmLastPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmLastPage.Click
         Try
-            For Each sptLayoutpanel As Control In Panel1.Controls
-                If sptLayoutpanel.Name = "AcroPDFPage" Then
-                    Me.AcroPDFPage = CType(sptLayoutpanel, AxAcroPDFLib.AxAcroPDF)
+            For Each pageControl As Control In Panel1.Controls
+                If pageControl.Name = "AcroPDFPage" Then
+                    Me.AcroPDFPage = CType(pageControl, AxAcroPDFLib.AxAcroPDF)
                     AcroPDFPage.gotoLastPage()
                 End If
             Next
@@ -159,7 +160,7 @@ Friend Class frmPDFReader
     End Sub
     ''' <summary>
     ''' Passes the file to the external viewer as semicolon-separated key=value pairs. Any failure
-    ''' to start it is ignored. ShowPDFFile calls this without nameddest, so filefromtype is sent
+    ''' to start it is reported to the user. ShowPDFFile calls this without nameddest, so filefromtype is sent
     ''' empty.
     ''' </summary>
     Private Sub LaunchNewPDFViewer(ByVal filename As String _
@@ -169,7 +170,7 @@ Friend Class frmPDFReader
         Try
             System.Diagnostics.Process.Start(TELTANORPathEXE & "\TELTANORControlCenter\qssnetpdfviewer.exe", "cmd=PDFVIEW;filefrompath=" & foldername & ";filefrom=" & filename & ";filefromtype=" & nameddest)
         Catch ex As Exception
-
+            MsgBox("Unable to start the PDF viewer." & vbCrLf & vbCrLf & ex.Message, vbOKOnly Or vbExclamation, "Open PDF File")
         End Try
     End Sub
     Friend Sub ShowPDFFile(ByVal filename As String _
@@ -182,7 +183,7 @@ Friend Class frmPDFReader
         ' ======================================================================
         ' filename (String): PDF file (including path)
         ' ======================================================================
-        '   CheckPDF Revisions:  14 Feb 2018, changes for Adobe PDF not downloading issue 83
+        '   CheckPDF Revisions:  14 Feb 2018, changes for Adobe PDF not downloading
         ' ================================================================================================
         '
         ' Check to see if Adobe Acrobat Reader is Installed

@@ -346,7 +346,7 @@ Friend Class frmPrintOptions
                     'Open the file with the Excel Wizard
                     TELTANORGridNET.ExportToExcelWiz(ExcelFilePath)
                 Catch e As Exception
-
+                    MsgBox("The file could not be opened in Excel: " & e.Message, MsgBoxStyle.Critical)
                 End Try
             End If
 
@@ -382,6 +382,7 @@ Friend Class frmPrintOptions
                         End With
                     End If
                 Catch ex As Exception
+                    MsgBox("The text file could not be created or opened: " & ex.Message, MsgBoxStyle.Critical)
                 End Try
             End If
 
@@ -401,7 +402,8 @@ Friend Class frmPrintOptions
                     TELTANORGridNET.ExportToFile(FileName, _CallerForm.grdPrint, True, DelimiterString)
 
                 Catch ex As Exception
-
+                    MsgBox("The file for the PDF could not be created: " & ex.Message, MsgBoxStyle.Critical)
+                    Return
                 End Try
 
                 'Check if the Text2PDF Form is loaded - it will be set to Nothing
@@ -416,7 +418,7 @@ Friend Class frmPrintOptions
                 'Now we are loading up the form,setup the grid file first
                 _PDFForm.GridFileLocation = FileName
                 ' ShowDialog blocks until the PDF form closes, so the options form is closed only
-                ' after that, in OK_Button_Click_1.
+                ' after that, in OK_Button_Click.
                 _PDFForm.ShowDialog(Me)
 
             End If
@@ -658,7 +660,7 @@ Friend Class frmPrintOptions
         End If
     End Sub
 
-    Private Sub OK_Button_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         PerformAction(_Target)
         ' The form closes after the action whatever its outcome. FormClosed then raises
         ' OptionsClosed.

@@ -4,7 +4,7 @@ Public Class frmVideo
     Private _mainForm As Form
     Private WebBrowser1 As System.Windows.Forms.WebBrowser
 
-    Private Sub frmVideo_FormClosing(ByVal sevdpr As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmVideo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             SaveSettings()
             Try
@@ -34,7 +34,7 @@ Public Class frmVideo
         End Try
     End Sub
 
-    Private Sub frmVideo_Load(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVideo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
            
             ApplySettings()
@@ -71,12 +71,11 @@ Public Class frmVideo
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' This keeps the top-left corner at 1 or more and within the primary screen
-                    ' bounds.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then
+                    ' This keeps the top-left corner within the bounds of all screens.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then
                         Me.Top = 1
                     End If
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then
                         Me.Left = 1
                     End If
                 End If
@@ -91,11 +90,11 @@ Public Class frmVideo
         Busy = False
     End Sub
 
-    Private Sub frmVideo_Shown(sevdpr As Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmVideo_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
         Me.Activate()
     End Sub
-    Private Sub tsmClose_Click(sevdpr As Object, e As System.EventArgs) Handles tsmClose.Click
-        DoClose(sevdpr)
+    Private Sub tsmClose_Click(sender As Object, e As System.EventArgs) Handles tsmClose.Click
+        DoClose(sender)
     End Sub
 
     ''' <summary>
@@ -107,7 +106,7 @@ Public Class frmVideo
         Try
             Me.WebBrowser1 = New System.Windows.Forms.WebBrowser
             With Me.WebBrowser1
-                .Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+                .Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
                 .Dock = Windows.Forms.DockStyle.Bottom
                 .IsWebBrowserContextMenuEnabled = False
                 .Location = New System.Drawing.Point(0, 28)
@@ -221,8 +220,8 @@ Public Class frmVideo
         Application.DoEvents()
     End Sub
 
-    Private Sub DoClose(ByVal sevdpr As Object)
-        CloseForm(sevdpr)
+    Private Sub DoClose(ByVal sender As Object)
+        CloseForm(sender)
     End Sub
 
     Private Sub SaveSettings()
@@ -241,8 +240,8 @@ Public Class frmVideo
         Try
             ' The defaults of 500 x 600 are raised to the minimum below, so a first run opens at
             ' 1020 x 763 on a large screen.
-            Me.Height = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-HEIGHT".ToLower, CStr(500)))
-            Me.Width = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-WIDTH".ToLower, CStr(600)))
+            Me.Height = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-HEIGHT".ToLower, "500"))
+            Me.Width = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-WIDTH".ToLower, "600"))
             If Me.Height < 763 Then
                 If Screen.PrimaryScreen.Bounds.Height > 763 Then
                     Me.Height = 763
@@ -258,12 +257,12 @@ Public Class frmVideo
                 End If
             End If
             Dim pt As New Point
-            pt.X = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-TOP".ToLower, CStr(0)))
+            pt.X = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-TOP".ToLower, "0"))
             ' A stored position outside the checked range falls back to 0.
             If Me.Width - pt.X < 0 Or pt.X < 1 Or pt.X > Screen.PrimaryScreen.Bounds.Width Then
                 pt.X = 0
             End If
-            pt.Y = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-LEFT".ToLower, CStr(0)))
+            pt.Y = CInt(QSSXDSProxy.SettingValue("GENERAL", "frmVideo-LEFT".ToLower, "0"))
             If Me.Height - pt.Y < 0 Or pt.Y < 0 Or pt.Y > Screen.PrimaryScreen.Bounds.Height Then
                 pt.Y = 0
             End If

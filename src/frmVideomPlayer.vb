@@ -58,7 +58,7 @@ Public Class frmVideomPlayer
     ''' Handlers are removed and the player killed first, with the restart point cleared, so no late
     ''' output or exit restarts a player behind the hidden form.
     ''' </summary>
-    Private Sub frmVideomPlayer_FormClosing(ByVal sevdpr As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmVideomPlayer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             RemoveHandler _vidPlay_Process.OutputDataReceived, AddressOf ProcessOutputHandler
         Catch ex As Exception
@@ -104,7 +104,7 @@ Public Class frmVideomPlayer
 
     End Sub
 
-    Private Sub frmVideomPlayer_Load(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmVideomPlayer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
             ' The log is overwritten on each load. AutoFlush keeps written lines on disk even if
@@ -147,9 +147,9 @@ Public Class frmVideomPlayer
                             Me.Width = Screen.PrimaryScreen.Bounds.Width - 10
                         End If
                     End If
-                    ' A position off the primary screen is moved back to 1.
-                    If Me.Top < 1 Or Me.Top > Screen.PrimaryScreen.Bounds.Height Then Me.Top = 1
-                    If Me.Left < 1 Or Me.Left > Screen.PrimaryScreen.Bounds.Width Then Me.Left = 1
+                    ' A position off all screens is moved back to 1.
+                    If Me.Top < SystemInformation.VirtualScreen.Top Or Me.Top > SystemInformation.VirtualScreen.Bottom Then Me.Top = 1
+                    If Me.Left < SystemInformation.VirtualScreen.Left Or Me.Left > SystemInformation.VirtualScreen.Right Then Me.Left = 1
                 End If
                 LorroZo.TELTANORNetBase.CoreRoutines.ValidateFormSizing(Me, 1058, 763, 0, 0, -1, -1, -1, -1)
             End If
@@ -160,12 +160,12 @@ Public Class frmVideomPlayer
 
     End Sub
   
-    Private Sub frmVideomPlayer_Shown(ByVal sevdpr As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmVideomPlayer_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.Activate()
     End Sub
 
 
-    Private Sub tsmClose_Click(ByVal sevdpr As Object, ByVal e As System.EventArgs)
+    Private Sub tsmClose_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         'back out future copies of mplayer
         Try
             If _vidPlay_Process.HasExited = False Then
@@ -252,9 +252,9 @@ Public Class frmVideomPlayer
         Try
             ' Defaults are volume 25, height 500 and width 600. The checks below raise a too small
             ' size to at least 763 by 1020, or to the screen size less 10.
-            tbVolume.Value = SettingValue("GENERAL", "mPlayer-volume".ToLower, CStr(25))
-            Me.Height = SettingValue("GENERAL", "mPlayer-HEIGHT".ToLower, CStr(500))
-            Me.Width = SettingValue("GENERAL", "mPlayer-WIDTH".ToLower, CStr(600))
+            tbVolume.Value = SettingValue("GENERAL", "mPlayer-volume".ToLower, "25")
+            Me.Height = SettingValue("GENERAL", "mPlayer-HEIGHT".ToLower, "500")
+            Me.Width = SettingValue("GENERAL", "mPlayer-WIDTH".ToLower, "600")
             If Me.Height < 763 Then
                 If Screen.PrimaryScreen.Bounds.Height > 763 Then
                     Me.Height = 763
@@ -271,10 +271,10 @@ Public Class frmVideomPlayer
             End If
             Dim theLoc As System.Drawing.Point
             theLoc = New System.Drawing.Point
-            theLoc.X = SettingValue("GENERAL", "mPlayer-TOP".ToLower, CStr(0))
+            theLoc.X = SettingValue("GENERAL", "mPlayer-TOP".ToLower, "0")
             ' A stored coordinate outside the checked range falls back to 0.
             If (Me.Width - theLoc.X) < 0 Or theLoc.X < 1 Or theLoc.X > Screen.PrimaryScreen.Bounds.Width Then theLoc.X = 0
-            theLoc.Y = SettingValue("GENERAL", "mPlayer-LEFT".ToLower, CStr(0))
+            theLoc.Y = SettingValue("GENERAL", "mPlayer-LEFT".ToLower, "0")
             If (Me.Height - theLoc.Y) < 0 Or theLoc.Y < 0 Or theLoc.Y > Screen.PrimaryScreen.Bounds.Height Then theLoc.Y = 0
             Me.Location = theLoc
         Catch ex As Exception

@@ -871,6 +871,7 @@ Public Class AccountClassValidator
     Private Shared Sub ProcessGetAccountClassValidationInfo(ByVal sender As Object, ByRef MH As TELTANORSocketProxy.MessageHeaderNET, ByVal strInfo As String, ByVal ServerReqStatus As TELTANORSocketProxy.ServerRequestStatus)
         ' Detached first, so a later reply on the shared callback does not run this handler again.
         RemoveHandler CurrSocketCallback.NotifyReceiveComplete, AddressOf ProcessGetAccountClassValidationInfo
+        RemoveHandler CurrSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
 
         Try
 
@@ -938,7 +939,7 @@ Public Class AccountClassValidator
         _District = New LorroZo.Databases.GLDSYS.DISTRICT(Nothing)
 
         Dim myTask As New ServerTaskInfo("GLD", "GLD", "GENERAL")
-        Dim Request As New ServerCommandInfo(myTask, "04", "06", "00", "N", cmdInfo)
+        Dim Request As New ServerCommandInfo(myTask, STR_04, STR_06, STR_00, "N", cmdInfo)
 
         theGLDSocket.SendCommand(myTask, Request)
 
@@ -1082,7 +1083,7 @@ Public Class AccountClassValidator
 
         Dim myTask = New ServerTaskInfo("GLD", "AP", "GENERAL")
         CurrSocket.SendCommand(myTask, _
-                               New ServerCommandInfo(myTask, "10", "06", "00", "N", buff))
+                               New ServerCommandInfo(myTask, STR_10, STR_06, STR_00, "N", buff))
 
         ' ProcessGetAdditionalAcctClassValidationInfo clears _IsProcessing in its Finally.
         While _IsProcessing
@@ -1100,6 +1101,7 @@ Public Class AccountClassValidator
                                                                    ByVal ServerReqStatus As TELTANORSocketProxy.ServerRequestStatus)
 
         RemoveHandler _currSocketCallback.NotifyReceiveComplete, AddressOf ProcessGetAdditionalAcctClassValidationInfo
+        RemoveHandler _currSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
 
         Try
             Select Case MH.strStatus

@@ -117,13 +117,13 @@ Public Class AccountClassValidatorPerpay
         ''' </summary>
         Public ReadOnly Property PassedValidation As Boolean
             Get
-                Dim ATest As Boolean = False
+                Dim anyFailed As Boolean = False
                 If _AccountValidationBuffer IsNot Nothing Then
                     For Each retData As ReturnInfo In _AccountValidationBuffer.ReturnData
-                        If retData.ErrorCode <> 0 Then ATest = True
+                        If retData.ErrorCode <> 0 Then anyFailed = True
                     Next
                 End If
-                Return Not ATest
+                Return Not anyFailed
             End Get
         End Property
         Public ReturnData() As ReturnInfo
@@ -157,7 +157,7 @@ Public Class AccountClassValidatorPerpay
                             .ErrorText = V.Substring(50, 50)
                             'Error Message
 
-                            If .ErrorCode = 0 Then
+                            If .ErrorCode <> 0 Then
                                 .ErrorMessage = .UnformattedAccount.Trim & " - " & .ErrorText & " (Err Code: " & .ErrorCode.ToString().PadLeft(4, "0"c).Trim & ")"
                             End If
                         End With
@@ -210,10 +210,8 @@ Public Class AccountClassValidatorPerpay
             CurrSocketCallback.SuppressStatus = True
             AddHandler CurrSocketCallback.NotifyReceiveComplete, AddressOf ProcessValidAccountNumbers
             AddHandler CurrSocketCallback.NotifyServerTimeout, AddressOf HandleTimeout
-            Dim myTaskInfo As New ServerTaskInfo
-            Dim myCmdinfo As New ServerCommandInfo
-            myTaskInfo = New ServerTaskInfo("HRE", "HRPPMN", "GENERAL")
-            myCmdinfo = New ServerCommandInfo(myTaskInfo, "15", "01", "00", "Y", msg)
+            Dim myTaskInfo As New ServerTaskInfo("HRE", "HRPPMN", "GENERAL")
+            Dim myCmdinfo As New ServerCommandInfo(myTaskInfo, "15", "01", "00", "Y", msg)
             SearchSocket.SendCommand(myTaskInfo, myCmdinfo)
 
             ' No time limit here: only a status 03 or 04 reply or NotifyServerTimeout ends the
@@ -238,6 +236,7 @@ Public Class AccountClassValidatorPerpay
         Catch ex As Exception
 
         Finally
+            RemDatabaseEventHandles()
             RegisterSocketCallBack(OrigSocketCallback)
             CurrSocket.MyCallBack = OrigSocketCallback
         End Try
@@ -432,12 +431,12 @@ Public Class SaveCustomSettings
                 Me.Height = 300
             End Try
             Try
-                Me.X = CInt(Mid(Settings, 13, 6))
+                Me.X = CInt(Mid(Settings, 13, 6).TrimStart("0"c))
             Catch ex As System.Exception
                 Me.X = 0
             End Try
             Try
-                Me.Y = CInt(Mid(Settings, 19, 6))
+                Me.Y = CInt(Mid(Settings, 19, 6).TrimStart("0"c))
             Catch ex As System.Exception
                 Me.Y = 0
             End Try

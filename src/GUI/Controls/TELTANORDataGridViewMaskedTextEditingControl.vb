@@ -52,14 +52,14 @@ Namespace GUI.Controls
             ' The cast yields Nothing only when there is no current cell, so style values are
             ' applied only then are skipped; a current cell of any other cell type throws here
             ' instead.
-            Dim _reviewText As TELTANORDataGridViewMaskedTextCell = CType(Me._dataGridView.CurrentCell, TELTANORDataGridViewMaskedTextCell)
+            Dim maskedCell As TELTANORDataGridViewMaskedTextCell = CType(Me._dataGridView.CurrentCell, TELTANORDataGridViewMaskedTextCell)
 
-            If Not _reviewText Is Nothing Then
-                Me.PromptChar = _reviewText.PromptChar
-                Me.Mask = _reviewText.Mask
-                Me.AllowPromptAsInput = _reviewText.AllowPromptAsInput
-                Me.ResetOnPrompt = _reviewText.ResetOnPrompt
-                Me.ResetOnSpace = _reviewText.ResetOnSpace
+            If Not maskedCell Is Nothing Then
+                Me.PromptChar = maskedCell.PromptChar
+                Me.Mask = maskedCell.Mask
+                Me.AllowPromptAsInput = maskedCell.AllowPromptAsInput
+                Me.ResetOnPrompt = maskedCell.ResetOnPrompt
+                Me.ResetOnSpace = maskedCell.ResetOnSpace
 
                 Me.ForeColor = dataGridViewCellStyle.ForeColor
                 Me.BackColor = dataGridViewCellStyle.BackColor
@@ -157,13 +157,12 @@ Namespace GUI.Controls
             ' Notify the DataGridView that the contents of the cell
             ' have changed.
             MyBase.OnTextChanged(e)
-            ' The flag is set on every text change, and the text is also written straight into the
-            ' grid's current cell. The cell therefore follows each keystroke, not only the final
-            ' commit.
+            ' The flag is set on every text change, and the grid is told the current cell is
+            ' dirty. The cell value is only updated when the edit is committed.
             Me.EditingControlValueChanged = True
 
             If Not Me.EditingControlDataGridView Is Nothing Then
-                Me.EditingControlDataGridView.CurrentCell.Value = Me.Text
+                Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
             End If
 
         End Sub
