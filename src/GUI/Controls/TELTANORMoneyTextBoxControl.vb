@@ -469,13 +469,11 @@ Public Class TELTANORMoneyTextBoxControl
         Dim baseCalled As Boolean = False
         Dim oDataObject As DataObject = Nothing
         Try
-            Dim oStringFormat As String = String.Empty
             If (m.Msg = WM_COPY) Then
                 RaiseEvent BeforeTextCopy(Me, New EventArgs())
             ElseIf (m.Msg = WM_PASTE) Then
-                ' copy current clipboard value for restore later
+                ' the whole clipboard is copied below for restore later
                 Dim stringFormat As String = Clipboard.GetData(DataFormats.StringFormat)
-                oStringFormat = stringFormat
                 ' update clipboard value
                 If Not (String.IsNullOrEmpty(stringFormat)) Then
                     oDataObject = CopyClipboardData()
