@@ -83,28 +83,13 @@ Public Class TELTANORAccountClassCell
 
         If ctl IsNot Nothing Then
 
-            ' A Static local in an instance method is kept per cell, and every edit copies its
-            ' stored Value into the control after InitMe.
-            Static bFirstRun As Boolean = True
+            'We need this or flipping among different accounts
+            InitMe(ctl)
 
-            If bFirstRun Then
-                bFirstRun = False
-
-                'We need this or flipping among different accounts
-                InitMe(ctl)
-
-                If Me.Value IsNot Nothing Then
-                    ctl.FormattedText = Me.Value.ToString
-                End If
-            Else
-                InitMe(ctl)
-
-                If Me.Value IsNot Nothing Then
-                    ' Later edits reload the stored value into the control after InitMe has reset
-                    ' its layout and text.
-                    ctl.FormattedText = Me.Value.ToString
-                End If
-
+            If Me.Value IsNot Nothing Then
+                ' Every edit reloads the stored value into the control after InitMe has reset
+                ' its layout and text.
+                ctl.FormattedText = Me.Value.ToString
             End If
         End If
     End Sub
