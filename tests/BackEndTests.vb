@@ -20,6 +20,7 @@ Public Class BackEndTests
         Assert.Equal({3, 9, 2, 4}, {d.AcNoFields, d.AcctclassLen, d.AcFieldLen(1), d.AcFieldLen(2)})
         Assert.Equal({"0002", "-", "N"}, {d.AcFieldId(1), d.AcFieldDelim(1), d.AcFieldType(1)})
         Assert.Equal("", CType(AccountClassValidator.GetGLDSYSDistrict(s, "9", "24"), GLDSYS.DISTRICT).No)
+        Assert.Null(s.MyCallBack) ' the socket's own (no) callback is back after the blank reply
         Assert.Null(AccountClassValidator.GetAccountClassFullValidationInfo(s, "9", "24", "PO", "100105100"))
     End Sub
 
@@ -32,6 +33,9 @@ Public Class BackEndTests
         Assert.Equal(V.AccountNotOpen, check("100105200").Info)
         Assert.Equal(V.AccountPseudoCodeNotDefined, check("200206300").Info)
         Assert.Equal("Account not on file: no such Function", check("100115100").ToString)
+        Dim garbled As New AccountClassValidator.AcctClassValidationInfo(V.AccountValid)
+        garbled.Parse("-x") ' a reply with no digit at the result position
+        Assert.Equal(V.AccountUnknownError, garbled.Info)
 
         ' With nothing listening, and with a server that accepts and never answers, each call
         ' returns its blank, invalid or empty result.

@@ -208,7 +208,8 @@ Public Class AccountClassValidator
             Dim val As Integer = 0
             ' Start from Uninitialized so that a throw inside Parse leaves a non-valid state.
             _info = AcctClassValidations.AccountInformationUninitialized
-            Integer.TryParse(str, val)
+            ' A reply with no number at the result position is an unknown error, not a valid account.
+            If Not Integer.TryParse(str, val) Then val = AcctClassValidations.AccountUnknownError
             Try
                 _info = CType(val, AcctClassValidations)
             Catch ex As Exception
@@ -958,6 +959,8 @@ Public Class AccountClassValidator
         ' GetGLDSYSDistrict.
         If CurrSocketCallback.Records(LBound(CurrSocketCallback.Records)) Is Nothing AndAlso _
             MH.strStatus = STR_03 Then
+            TELTANORGlobal.RegisterSocketCallBack(OrigSocketCallback)
+            CurrSocket.MyCallBack = OrigSocketCallback
             _IsProcessing = False
             Exit Sub
         End If
@@ -1139,8 +1142,8 @@ Public Class AccountClassValidator
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing when the district number is blank, which includes the blank record returned
-    ''' when no district was found.
+    ''' Returns Nothing when the district is not found ("04") or its number is blank, which includes
+    ''' the blank record returned on a "03" reply with no record.
     ''' </summary>
     Public Shared Function GetAccountClassFullValidationInfo(ByRef theSocket As TELTANORSocketProxy, ByVal diNo As String, ByVal year As String, ByVal recType As String, ByVal unformattedAcctClassNumber As String) As AccountClassFullValidationInfo
         Dim myResult As AccountClassFullValidationInfo = Nothing
@@ -1148,7 +1151,7 @@ Public Class AccountClassValidator
         Dim districtObj As LorroZo.Databases.IMasterfileRetriever = GetGLDSYSDistrict(theSocket, diNo, year)
         Dim dist As LorroZo.Databases.GLDSYS.DISTRICT = If(districtObj Is Nothing, Nothing, CType(districtObj, LorroZo.Databases.GLDSYS.DISTRICT))
 
-        If String.IsNullOrEmpty(Trim(dist.No)) Then
+        If dist Is Nothing OrElse String.IsNullOrEmpty(Trim(dist.No)) Then
             Return myResult
         End If
 
@@ -1161,7 +1164,7 @@ Public Class AccountClassValidator
     End Function
     ''' <summary>
     ''' Runs the main account check and then the AP check, and combines both. Nothing is returned
-    ''' for a blank district number.
+    ''' for no district or a blank district number.
     ''' </summary>
     Public Shared Function GetAccountClassFullValidationInfo(ByRef theSocket As TELTANORSocketProxy, _
                                                              ByVal CurrentDistRecord As LorroZo.Databases.GLDSYS.DISTRICT, _
@@ -1171,7 +1174,7 @@ Public Class AccountClassValidator
 
         Dim dist = CurrentDistRecord
 
-        If String.IsNullOrEmpty(Trim(dist.No)) Then
+        If dist Is Nothing OrElse String.IsNullOrEmpty(Trim(dist.No)) Then
             Return myResult
         End If
 
