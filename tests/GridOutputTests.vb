@@ -82,7 +82,7 @@ Public Class GridOutputTests
     End Sub
 
     <Fact>
-    Public Sub PageCountTakesAWholePageForAPartOfOne()
+    Public Sub PageCountTakesAWholePageForAPartOfOneAndThePreviewPrintsEachPage()
         Dim g As TELTANORGridNET = ThreeRows()
         Using host As New Form With {.ShowInTaskbar = False, .Size = New Size(400, 2000)}
             host.Controls.Add(g)
@@ -90,6 +90,22 @@ Public Class GridOutputTests
             Dim doc As New PrintDocument()
             g.Height = CInt(doc.DefaultPageSettings.Bounds.Height - doc.DefaultPageSettings.Margins.Top - doc.DefaultPageSettings.Margins.Bottom) * 13 \ 10
             Assert.Equal(2, g.CalculatePageCount(False))
+            ' Print from the preview of a grid away from its form's corner.
+            g.Location = New Point(30, 40)
+            Dim pages As PreviewPageInfo() = Nothing
+            Drive(Sub() g.PrintPreview(), [Step]("PrintPreviewDialog", Sub(f)
+                                                                          Pump(1000) ' the preview has drawn its pages
+                                                                          Dim shown As PrintDocument = CType(f, PrintPreviewDialog).Document
+                                                                          Dim printer As New PreviewPrintController()
+                                                                          shown.PrintController = printer
+                                                                          shown.Print() ' as the dialog's Print button does
+                                                                          pages = printer.GetPreviewPageInfo()
+                                                                          f.Close()
+                                                                      End Sub))
+            Assert.Equal(2, pages.Length)
+            ' The grid's top-left corner (its header) is printed at the page's top-left margin.
+            Dim corner As Color = CType(pages(0).Image, Bitmap).GetPixel(doc.DefaultPageSettings.Margins.Left + 10, doc.DefaultPageSettings.Margins.Top + 10)
+            Assert.NotEqual(Color.White.ToArgb(), corner.ToArgb())
         End Using
     End Sub
 
@@ -155,15 +171,19 @@ Public Class GridOutputTests
         Assert.Equal("Bob", table.Rows(1)("colName"))
         Assert.Equal("1234.5", table.Rows(1)("colAmount"))
 
+        g.Rows(0).Cells(1).Value = Nothing
         Dim rs As ADODB.Recordset = TELTANORGridNET.CreateRecordsetFromDataGrid(g)
         Assert.Equal(3, rs.RecordCount)
         Assert.Equal(ADODB.DataTypeEnum.adCurrency, rs.Fields("colAmount").Type)
+        Assert.Equal(ADODB.DataTypeEnum.adVarWChar, rs.Fields("colName").Type) ' an unbound text column
         Assert.Equal(12.5D, rs.Fields("colAmount").Value)
+        Assert.Equal(DBNull.Value, rs.Fields("colCode").Value) ' the empty cell
         Dim unbound As ADODB.Recordset = TELTANORGridNET.CreateRecordSetFromUnboundGrid(g)
         Assert.Equal("Ann", unbound.Fields("Name").Value)
 
         Dim startedBefore As Integer = Excel.Application.Started.Count
-        TELTANORGridNET.ExportToExcel(g, False, False, True)
+        TELTANORGridNET.ExportToExcel(g, True, False, True)
+        Assert.True(Excel.Application.Started(startedBefore).Workbooks(1).Saved)
         Dim xl As Excel.Worksheet = Sheet(Excel.Application.Started(startedBefore), 1)
         Assert.Equal({"Name", "Code", "Ann", "Cy"}, {xl.Cells(1, 1).Value, xl.Cells(1, 2).Value, xl.Cells(2, 1).Value, xl.Cells(4, 1).Value})
 
@@ -192,6 +212,11 @@ Public Class GridOutputTests
         Dim txt As String = _dir & "order.txt"
         TELTANORGridNET.ExportToFile(txt, g, True, ",")
         Assert.Equal({"Amount,Name", "1234.5,Bob", "7,Cy", "12.5,Smith Ann"}, File.ReadAllLines(txt))
+        Dim plain As New DataGridView With {.AllowUserToAddRows = False}
+        plain.Columns.Add("a", "A")
+        plain.Rows.Add("x")
+        TELTANORGridNET.ExportToFile(txt, plain, True, ",")
+        Assert.Equal({"A", "x"}, File.ReadAllLines(txt))
     End Sub
 
     <Fact>

@@ -79,9 +79,15 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Workbook
         Public ReadOnly Property Worksheets As New Sheets()
         Public Property Name As String = ""
+        ''' <summary>True once saved; the stand-in keeps the workbook in memory and writes no file.</summary>
+        Public Property Saved As Boolean
 
         Public Sub New()
             Worksheets.Add()
+        End Sub
+
+        Public Sub Save()
+            Saved = True
         End Sub
 
         Public ReadOnly Property ActiveSheet As Object

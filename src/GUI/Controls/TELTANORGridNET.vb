@@ -815,7 +815,7 @@ Public Class TELTANORGridNET
                 ' if bitmap is 1001 pixels wide, the picturebox shows only
                 ' 1000 pixels of the bitmap (i.e. starting at 0 and ending up 999)
 
-                Me.DrawToBitmap(FormDisplayBMP, Me.Bounds)
+                Me.DrawToBitmap(FormDisplayBMP, New Rectangle(0, 0, Me.Width, Me.Height))
 
                 ' Copies one margin-sized slice at full size, without scaling.
                 .DrawImage(FormDisplayBMP, New Rectangle(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Width, e.MarginBounds.Height), New Rectangle(p1x, p1y, e.MarginBounds.Width, e.MarginBounds.Height), GraphicsUnit.Pixel)
@@ -833,6 +833,11 @@ Public Class TELTANORGridNET
 
         End If
 
+    End Sub
+
+    ' Every print run starts at the first page, also the one the preview dialog's Print button starts.
+    Private Sub _MyPrintDocument_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles _MyPrintDocument.BeginPrint
+        _CurrentPage = 0
     End Sub
 
     ''' <summary>
@@ -1806,6 +1811,9 @@ Public Class TELTANORGridNET
                 ElseIf (DGVColumn.ValueType Is GetType(String)) Then
                     fieldType = ADODB.DataTypeEnum.adVarWChar
 
+                Else
+                    ' Object and unlisted types, as unbound text columns have, are kept as text.
+                    fieldType = ADODB.DataTypeEnum.adVarWChar
                 End If
 
 
@@ -1835,7 +1843,7 @@ Public Class TELTANORGridNET
 
                     'If the cell value is empty, set the recordset 
                     'field value to null, else set it to the cell value.
-                    If row.Cells(DGVColumn.Name).Value.ToString = "" Then
+                    If row.Cells(DGVColumn.Name).Value Is Nothing OrElse row.Cells(DGVColumn.Name).Value.ToString = "" Then
 
                         If ((rsReturn.Fields(DGVColumn.Name).Attributes And ADODB.FieldAttributeEnum.adFldIsNullable) <> 0) Then
                             rsReturn.Fields(DGVColumn.Name).Value = DBNull.Value
@@ -2222,6 +2230,9 @@ Public Class TELTANORGridNET
             xlsheet.Columns.AutoFit()
             xlsheet.Rows.AutoFit()
             xlapp.UserControl = True
+            If bolSave Then xlapp.Workbooks(1).Save()
+            ' An instance that was not opened for the user is not left running hidden.
+            If Not bolOpen Then xlapp.Application.Quit()
         Catch ex As Exception
             GoTo ExportToXls_Error
         End Try
@@ -2335,7 +2346,7 @@ ExportToXls_Error:
     ''' Counts visible columns only, so hidden columns are left out of every export that uses this
     ''' count.
     ''' </summary>
-    Private Shared Function getVisibleColumnCount(ByRef DGV As TELTANORGridNET) As Integer
+    Private Shared Function getVisibleColumnCount(ByRef DGV As DataGridView) As Integer
         Dim intCntr As Integer = 0
         If DGV.Columns Is Nothing Then
             Return 0
