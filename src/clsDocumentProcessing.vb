@@ -446,7 +446,10 @@ Public Class clsDocumentProcessing
            _docs(i).FileLocation = TMPDocument.FileLocation
            'Only one location per video for now.
            Exit Sub
-         ElseIf _docs(i).MY_ID = TMPDocument.MY_ID And _docs(i).Link_ID = TMPDocument.Link_ID And TMPDocument.Line_Type <> "vidx" Then
+         ' A record takes the place of one of its own type (or of a stray desc or keyw entry), desc
+         ' and keyw lines join any record with the ID, and index lines neither match nor are matched.
+         ElseIf _docs(i).MY_ID = TMPDocument.MY_ID And _docs(i).Link_ID = TMPDocument.Link_ID And TMPDocument.Line_Type <> "vidx" And _docs(i).Line_Type <> "vidx" _
+           And (_docs(i).Line_Type = TMPDocument.Line_Type Or InStr("desckeyw", _docs(i).Line_Type) > 0 Or InStr("desckeyw", TMPDocument.Line_Type) > 0) Then
 					' This runs before replacement, while the earlier entry is still in the
 					' array, so a repeated ID of the same type is reported here.
 					If __CheckForDocErrors Then

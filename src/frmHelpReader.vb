@@ -31,11 +31,13 @@ Public Class frmHelpReader
     End Sub
 
     ''' <summary>
-    ''' The close is cancelled and the form hidden, so the instance and its tabs are reused on the
-    ''' next ShowPDFFile. Settings are saved on every close attempt.
+    ''' A close by the user is cancelled and the form hidden, so the instance and its tabs are reused
+    ''' on the next ShowPDFFile; an application exit or shutdown closes it. Settings are saved on
+    ''' every close attempt.
     ''' </summary>
     Private Sub frmHelpReaderData_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
+        If e.CloseReason <> CloseReason.UserClosing Then Return
         e.Cancel = True
         Me.Hide()
         ' Only a main form that is already visible is brought forward. Setting TopMost on and then
@@ -349,7 +351,7 @@ Public Class frmHelpReader
             End If
             Location = formLocation
         Catch ex As Exception
-            MsgBox("frmHelpReader ApplySettings failed error>" & ex.InnerException.ToString(), MsgBoxStyle.OkOnly)
+            MsgBox("frmHelpReader ApplySettings failed error>" & ex.Message.ToString(), MsgBoxStyle.OkOnly)
         End Try
     End Sub
 

@@ -14,8 +14,10 @@ Public Class frmVideo
             Catch ex2 As Exception
 
             End Try
-            ' Closing is cancelled and the form is only hidden, so the same instance (and its
-            ' browser) can be shown again through ShowVideo.
+            ' A close by the user is cancelled and the form is only hidden, so the same instance
+            ' (and its browser) can be shown again through ShowVideo. An application exit or
+            ' shutdown closes it.
+            If e.CloseReason <> CloseReason.UserClosing Then Return
             e.Cancel = True
             Application.DoEvents()     
             Me.Hide()

@@ -80,8 +80,10 @@ Public Class frmVideomPlayer
         Try
             WriteStatusLog("frmVideomPlayer_FormClosing: closing video form")
             SaveSettings()
-            ' Closing only hides the form. The instance, its log writer and its settings stay
-            ' alive for the next PlayVideo call.
+            ' A close by the user only hides the form. The instance, its log writer and its
+            ' settings stay alive for the next PlayVideo call. An application exit or shutdown
+            ' closes it.
+            If e.CloseReason <> CloseReason.UserClosing Then Return
             e.Cancel = True
             System.Windows.Forms.Application.DoEvents()
             Me.Hide()
@@ -602,6 +604,9 @@ Public Class frmVideomPlayer
             _vidPlay_Process.StartInfo.RedirectStandardError = True
             _vidPlay_Process.StartInfo.FileName = TELTANORPathEXE & "\TELTANORControlCenter\mplayer.exe"
             _vidPlay_Process.StartInfo.CreateNoWindow = True
+            ' Exited is raised, on this form's thread, when the player ends on its own or crashes.
+            _vidPlay_Process.EnableRaisingEvents = True
+            _vidPlay_Process.SynchronizingObject = Me
         Catch ex As Exception
 
         End Try
@@ -649,7 +654,11 @@ Public Class frmVideomPlayer
             MsgBox("Unable to start video player", MsgBoxStyle.Critical, "Start playing video")
             If _vidPlay_Process IsNot Nothing Then
                 NextRestartTimePoint = ""
-                _vidPlay_Process.Kill()
+                ' A player that never started cannot be killed.
+                Try
+                    _vidPlay_Process.Kill()
+                Catch
+                End Try
             End If
             Exit Sub
 
@@ -800,6 +809,7 @@ Public Class frmVideomPlayer
         SendCommand("get_time_pos")
         If RestartVideoNow Then
             If NextRestartTimePoint = "" Then
+                RestartVideoNow = False
                 StopVideo()
             Else
                 RestartVideoNow = False
