@@ -110,8 +110,12 @@ Public Class ControlsTests
             d.DateTimeFormat = E.TELTANORDateTimeFormat.yy_MM_dd
             d.MaskedTB.Text = "24/03/16" : f.ValidateChildren()
             Assert.Equal(New Date(2024, 3, 16), d.Value)
+            f.ActiveControl = d.MaskedTB
+            Assert.Equal(Color.FromArgb(&HFFF0F8FF).ToArgb(), d.MaskedTB.BackColor.ToArgb()) ' the focus colour
             d.Editable = False
             Assert.True(d.MaskedTB.ReadOnly)
+            d.BackColorOnUnEditable = Color.Pink
+            Assert.Equal(Color.Pink, d.MaskedTB.BackColor)
             Assert.Equal("03/15/2024", TELTANORDateTimePicker.GetDateInTELTANORStandardFormat(New Date(2024, 3, 15), True))
             Assert.Equal("", TELTANORDateTimePicker.GetDateInTELTANORStandardFormat(TELTANORDateTimePicker.ZERO_DATE, True))
         End Using

@@ -693,8 +693,10 @@ Partial Public Class TELTANORDateTimePicker
             End If
         End If
         Try
-            ' A colour change on the box is raised as the picker's own BackColorChanged.
-            OnBackColorChanged(e)
+            ' A colour change on the box is raised as the picker's own BackColorChanged. The base
+            ' call raises it without the override, which would put the picker's colour back on the
+            ' box and undo the focus or read-only colour.
+            MyBase.OnBackColorChanged(e)
         Catch ex As Exception
         End Try
     End Sub
