@@ -28,7 +28,7 @@ Partial Class frmAcctClassHelp
 		'
 		'cmdClose
 		'
-		Me.cmdClose.Location = New System.Drawing.Point(252, 228)
+		Me.cmdClose.Location = New System.Drawing.Point(252, 332)
 		Me.cmdClose.Name = "cmdClose"
 		Me.cmdClose.Size = New System.Drawing.Size(75, 24)
 		Me.cmdClose.TabIndex = 0
@@ -39,14 +39,14 @@ Partial Class frmAcctClassHelp
 		'
 		Me.lblHelp.Location = New System.Drawing.Point(12, 9)
 		Me.lblHelp.Name = "lblHelp"
-		Me.lblHelp.Size = New System.Drawing.Size(562, 216)
+		Me.lblHelp.Size = New System.Drawing.Size(562, 320)
 		Me.lblHelp.TabIndex = 1
 		'
 		'frmAcctClassHelp
 		'
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-		Me.ClientSize = New System.Drawing.Size(586, 264)
+		Me.ClientSize = New System.Drawing.Size(586, 368)
 		Me.Controls.Add(Me.lblHelp)
 		Me.Controls.Add(Me.cmdClose)
 		Me.MaximizeBox = False

@@ -8,8 +8,8 @@ Public Class frmAcctClassHelp
 
     Private Sub frmAcctClassHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' This text only documents the keys; editing it does not change how the keys are handled.
-		' Chr(13) & Chr(10) is a CRLF line break. The label keeps the size set in the designer, so
-		' lines past its height are cut off rather than growing the form.
+		' Chr(13) & Chr(10) is a CRLF line break. The label keeps the size set in the designer, which
+		' holds all 24 lines.
 		lblHelp.Text _
 		 = "Valid Keys:" & Chr(13) & Chr(10) _
 	  & "('0' - '9', 'A' - 'Z')  Normal Entry" & Chr(13) & Chr(10) _

@@ -77,6 +77,8 @@ Public Class AccountClassTests
             Assert.Equal({True, False}, modes.ToArray)
             Keys("F11")
             Assert.Contains(Application.OpenForms.Cast(Of Form), Function(x) TypeOf x Is LorroZo.frmAcctClassHelp)
+            Dim help As Label = CType(Application.OpenForms.OfType(Of LorroZo.frmAcctClassHelp).Last().Controls("lblHelp"), Label)
+            Assert.True(help.GetPreferredSize(New Size(help.Width, 0)).Height <= help.Height, "the key list is cut off")
         End Using
     End Sub
 
