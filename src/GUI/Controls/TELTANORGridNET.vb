@@ -943,7 +943,6 @@ Public Class TELTANORGridNET
     ''' while it waits.
     ''' </summary>
     Public Function CalculatePageCount(ByVal isLandscape As Boolean) As Integer
-        _CurrentPage = 0
         ' Set before Print so that the page bounds behind the count match the orientation.
         _MyPrintDocument.DefaultPageSettings.Landscape = isLandscape
 
@@ -967,14 +966,11 @@ Public Class TELTANORGridNET
     End Function
 
     ''' <summary>
-    ''' _CurrentPage is reset so slicing starts at the top-left page. Copies is written into the
-    ''' shared printer settings and stays for later prints.
+    ''' Copies is written into the shared printer settings and stays for later prints.
     ''' </summary>
     Public Overloads Sub PrintGrid(ByVal ipHeading As String, _
                          ByVal IsLandscape As Boolean, _
                          ByVal numberOfCopies As Short)
-        _CurrentPage = 0
-
         With _MyPrintDocument
             .DocumentName = ipHeading
             .DefaultPageSettings.Landscape = IsLandscape
@@ -1001,8 +997,6 @@ Public Class TELTANORGridNET
     ''' </summary>
     Public Overloads Sub PrintPreview(ByVal ipHeading As String, ByVal IsLandscape As Boolean)
         Dim PrintPreviewDialog1 As New PrintPreviewDialog
-
-        _CurrentPage = 0
 
         With _MyPrintDocument
             .DocumentName = (ipHeading)
