@@ -808,11 +808,10 @@ Public Class frmVideomPlayer
     Private Sub tmrSendGetLengthPos_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSendGetPosition.Tick
         SendCommand("get_time_pos")
         If RestartVideoNow Then
+            RestartVideoNow = False
             If NextRestartTimePoint = "" Then
-                RestartVideoNow = False
                 StopVideo()
             Else
-                RestartVideoNow = False
                 RestartVideo()
             End If
         End If
