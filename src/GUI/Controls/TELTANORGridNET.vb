@@ -1837,7 +1837,7 @@ Public Class TELTANORGridNET
 
                     'If the cell value is empty, set the recordset 
                     'field value to null, else set it to the cell value.
-                    If row.Cells(DGVColumn.Name).Value Is Nothing OrElse row.Cells(DGVColumn.Name).Value.ToString = "" Then
+                    If Convert.ToString(row.Cells(DGVColumn.Name).Value) = "" Then
 
                         If ((rsReturn.Fields(DGVColumn.Name).Attributes And ADODB.FieldAttributeEnum.adFldIsNullable) <> 0) Then
                             rsReturn.Fields(DGVColumn.Name).Value = DBNull.Value
